@@ -1,0 +1,12 @@
+namespace PluginManager
+{
+    /// <summary>
+    /// Has no members.
+    /// </summary>
+    class Global
+    {
+        public Global()
+        {
+        }
+    }
+}
