@@ -303,11 +303,6 @@ namespace PluginManager
 
                     if (type != null)
                     {
-                        // The entry is added before the instance is created and its properties
-                        // read; if either throws, PluginArray gains an entry with no row and the
-                        // indexes drift apart.
-                        PluginArray.Add(new Plugin(files[i], PluginType.Managed));
-
                         object obj = Activator.CreateInstance(type);
 
                         itemArray.Add(new ListViewItem(
@@ -318,6 +313,9 @@ namespace PluginManager
                                                     GetProperty(obj,"Description").ToString()},
                                                     -1)
                                      );
+                        // The entry is added only once its row is made, so a plugin whose
+                        // properties throw leaves neither and the indexes stay aligned.
+                        PluginArray.Add(new Plugin(files[i], PluginType.Managed));
                     }
                 }
                 catch (Exception) { }
@@ -346,8 +344,6 @@ namespace PluginManager
                     {
                         if (NP.IsGameExPlugin)
                         {
-                            PluginArray.Add(new Plugin(files[i], PluginType.Native));
-
                             itemArray.Add(new ListViewItem(
                                                 new string[] {
                                                 NP.Name,
@@ -355,6 +351,7 @@ namespace PluginManager
                                                 NP.Author,
                                                 NP.Description },
                                                 -1));
+                            PluginArray.Add(new Plugin(files[i], PluginType.Native));
                         }
                     }
                 }
