@@ -242,6 +242,16 @@ namespace GameEx
 			lstGameName.SelectedIndices.Add(0);
 		}
 
+		// Run when the page is selected: Mono raises a page's Enter at every focus change inside
+		// it, which would reset the chosen game or input row at each click.
+		private void tabPlugin_SelectedIndexChanged(object sender, EventArgs e)
+		{
+			if (tabPlugin.SelectedTab == tabLEDInputMap)
+				tabLEDInputMap_Enter(sender, e);
+			else if (tabPlugin.SelectedTab == tabProfileEditor)
+				tabProfileEditor_Enter(sender, e);
+		}
+
 		private void cboSystem_SelectedIndexChanged(object sender, EventArgs e)
 		{
 			lstGameName.Items.Clear();
@@ -816,7 +826,7 @@ namespace GameEx
 						// The cast relies on ParityNames being in the same order as the ParityType
 						// values.
 						cboParity.SelectedIndex = (int)Global.BetaBrite.Parity;
-						cboStopBits.Text = Global.BetaBrite.StopBits.ToString();
+						cboStopBits.SelectedIndex = (int)Global.BetaBrite.StopBits - 1;
 						chkLCDEnabled.Checked = Global.BetaBrite.Enabled;
 						cboDisplayMode.SelectedIndex = Global.BetaBrite.GetModeIndex();
 						cboTextColor.SelectedIndex = Global.BetaBrite.GetColorIndex();
@@ -831,7 +841,7 @@ namespace GameEx
 						cboBaudRate.Text = Global.BPP440.BaudRate.ToString();
 						cboDataBits.Text = Global.BPP440.DataBits.ToString();
 						cboParity.SelectedIndex = (int)Global.BPP440.Parity;
-						cboStopBits.Text = Global.BPP440.StopBits.ToString();
+						cboStopBits.SelectedIndex = (int)Global.BPP440.StopBits - 1;
 						chkLCDEnabled.Checked = Global.BPP440.Enabled;
 						break;
 					case "CrystalFontz 631": 
@@ -843,7 +853,7 @@ namespace GameEx
 						cboBaudRate.Text = Global.CrystalFontz631.BaudRate.ToString();
 						cboDataBits.Text = Global.CrystalFontz631.DataBits.ToString();
 						cboParity.SelectedIndex = (int)Global.CrystalFontz631.Parity;
-						cboStopBits.Text = Global.CrystalFontz631.StopBits.ToString();
+						cboStopBits.SelectedIndex = (int)Global.CrystalFontz631.StopBits - 1;
 						chkLCDEnabled.Checked = Global.CrystalFontz631.Enabled;
 						break;
 					case "CrystalFontz 632/4": 
@@ -855,11 +865,10 @@ namespace GameEx
 						cboBaudRate.Text = Global.CrystalFontz632.BaudRate.ToString();
 						cboDataBits.Text = Global.CrystalFontz632.DataBits.ToString();
 						cboParity.SelectedIndex = (int)Global.CrystalFontz632.Parity;
-						cboStopBits.Text = Global.CrystalFontz632.StopBits.ToString();
+						cboStopBits.SelectedIndex = (int)Global.CrystalFontz632.StopBits - 1;
 						chkLCDEnabled.Checked = Global.CrystalFontz632.Enabled;
 						break;
 					case "PJRC": 
-						cboLCDSize.SelectedIndex = 1;
 						cboLCDFont.Enabled = true;
 						cboScrollSpeed.Enabled = true;
 						grpBetaBrite.Enabled = false;
@@ -867,10 +876,9 @@ namespace GameEx
 						cboBaudRate.Text = Global.PJRC.BaudRate.ToString();
 						cboDataBits.Text = Global.PJRC.DataBits.ToString();
 						cboParity.SelectedIndex = (int)Global.PJRC.Parity;
-						cboStopBits.Text = Global.PJRC.StopBits.ToString();
+						cboStopBits.SelectedIndex = (int)Global.PJRC.StopBits - 1;
 						chkLCDEnabled.Checked = Global.PJRC.Enabled;
-						// PJRC overrides the default size set at the top of this branch with its
-						// stored size, font and scroll speed.
+						// PJRC has no fixed size: it shows its stored size, font and scroll speed.
 						cboLCDSize.SelectedIndex = (int)Global.PJRC.LCDSize;
 						cboLCDFont.SelectedIndex = Global.PJRC.LCDFont;
 						cboScrollSpeed.SelectedIndex = Global.PJRC.ScrollSpeed;
@@ -884,7 +892,7 @@ namespace GameEx
 						cboBaudRate.Text = Global.ProLite.BaudRate.ToString();
 						cboDataBits.Text = Global.ProLite.DataBits.ToString();
 						cboParity.SelectedIndex = (int)Global.ProLite.Parity;
-						cboStopBits.Text = Global.ProLite.StopBits.ToString();
+						cboStopBits.SelectedIndex = (int)Global.ProLite.StopBits - 1;
 						chkLCDEnabled.Checked = Global.ProLite.Enabled;
 						break;
 				}
@@ -1485,6 +1493,12 @@ namespace GameEx
 				PopulateProfileEditor();
 				PopulateEvents();
 				PopulateOptions();
+
+				// Mono keeps every page shown above visible over the selected one until that page is
+				// selected and left again, so the pages not selected are hidden once filled.
+				foreach (TabPage tp in tabPlugin.TabPages)
+					if (tp != tabPlugin.SelectedTab)
+						tp.Hide();
 			}
 			catch (Exception ex)
 			{
@@ -2056,6 +2070,7 @@ namespace GameEx
             this.tabPlugin.SelectedIndex = 0;
             this.tabPlugin.Size = new System.Drawing.Size(608, 327);
             this.tabPlugin.TabIndex = 7;
+            this.tabPlugin.SelectedIndexChanged += new System.EventHandler(this.tabPlugin_SelectedIndexChanged);
             // 
             // tabLCD
             // 
@@ -2382,7 +2397,6 @@ namespace GameEx
             this.tabLEDInputMap.Text = "LED Input Map";
             this.tabLEDInputMap.UseVisualStyleBackColor = true;
             this.tabLEDInputMap.Visible = false;
-            this.tabLEDInputMap.Enter += new System.EventHandler(this.tabLEDInputMap_Enter);
             // 
             // grpInputCodes
             // 
@@ -2733,7 +2747,6 @@ namespace GameEx
             this.tabProfileEditor.TabIndex = 4;
             this.tabProfileEditor.Text = "Profile Editor";
             this.tabProfileEditor.UseVisualStyleBackColor = true;
-            this.tabProfileEditor.Enter += new System.EventHandler(this.tabProfileEditor_Enter);
             // 
             // lvwProfileEditor
             // 
@@ -3883,6 +3896,7 @@ namespace GameEx
             this.trkVolume.Size = new System.Drawing.Size(202, 16);
             this.trkVolume.TabIndex = 14;
             this.trkVolume.TickFrequency = 5;
+            this.trkVolume.Scroll += new System.EventHandler(this.trkVolume_Scroll);
             // 
             // lblVolume
             // 
@@ -3901,6 +3915,7 @@ namespace GameEx
             this.trkRate.Name = "trkRate";
             this.trkRate.Size = new System.Drawing.Size(202, 16);
             this.trkRate.TabIndex = 12;
+            this.trkRate.Scroll += new System.EventHandler(this.trkRate_Scroll);
             // 
             // lblRate
             // 

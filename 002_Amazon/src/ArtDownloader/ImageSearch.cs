@@ -95,7 +95,7 @@ namespace ArtDownloader
 					// Takes only the first result; an empty Details array throws here, which the
 					// callers treat as a failed attempt.
 					m_LargeImage = Info.Details[0].ImageUrlLarge;
-					return LargeImage;
+					return m_LargeImage;
 				}
 				return m_LargeImage;
 			}
@@ -107,7 +107,7 @@ namespace ArtDownloader
 				if(m_MediumImage == null)
 				{
 					m_MediumImage = Info.Details[0].ImageUrlMedium;
-					return MediumImage;
+					return m_MediumImage;
 				}
 				return m_MediumImage;
 			}
@@ -119,7 +119,7 @@ namespace ArtDownloader
 				if(m_SmallImage == null)
 				{
 					m_SmallImage = Info.Details[0].ImageUrlSmall;
-					return SmallImage;
+					return m_SmallImage;
 				}
 				return m_SmallImage;
 			}

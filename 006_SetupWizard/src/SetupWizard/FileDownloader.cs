@@ -31,19 +31,65 @@ namespace SetupWizard
 		private	System.Windows.Forms.Label		downloadLabel = new System.Windows.Forms.Label();
 		private	System.Windows.Forms.ProgressBar	progressBar = new System.Windows.Forms.ProgressBar();
 		private System.Windows.Forms.Timer      timerProgressBar = new System.Windows.Forms.Timer();
+		private	List<EmuProfile>	emuProfiles;
+		private	bool[]			checkList;
+
+		public delegate void DownloadFolderDelegate(string destinationFolder);
+		public event DownloadFolderDelegate OnDownloadFolder;
+		public delegate void DownloadCompleteDelegate(List<EmuProfile> emuProfileList, bool[] checkList);
+		public event DownloadCompleteDelegate OnDownloadComplete;
 
 		public FileDownloader(XmlSetting setting, string[] columnHeader, string destinationFolder, bool folderSelect)
+			: this(setting.OptionArray, columnHeader, setting.Default, destinationFolder, folderSelect)
+		{
+		}
+
+		/// <summary>
+		/// rows hold {"", name, description} per url; a null pathText shows no folder picker.
+		/// </summary>
+		public FileDownloader(string[] columnHeader, string[][] rows, string[] urls, string pathText, string destinationFolder)
+			: this(GetOptions(rows, urls), columnHeader, pathText, destinationFolder, pathText != null)
+		{
+		}
+
+		/// <summary>
+		/// Downloads emulator profiles into a folder the user picks; OnDownloadComplete then hands on
+		/// the profiles and which were ticked.
+		/// </summary>
+		public FileDownloader(List<EmuProfile> downloads, string defaultFolder)
+			: this(GetOptions(downloads), new string[] {"Select", "Name", "Info"}, defaultFolder, defaultFolder, true)
+		{
+			emuProfiles = downloads;
+		}
+
+		private static List<XmlOption> GetOptions(string[][] rows, string[] urls)
+		{
+			List<XmlOption> options = new List<XmlOption>();
+			for (int i = 0; i < urls.Length; i++)
+				options.Add(new XmlOption(rows[i][1], "", urls[i], "", rows[i][2]));
+			return options;
+		}
+
+		private static List<XmlOption> GetOptions(List<EmuProfile> downloads)
+		{
+			List<XmlOption> options = new List<XmlOption>();
+			foreach (EmuProfile emu in downloads)
+				options.Add(new XmlOption(emu.Name, "", emu.Url, "", emu.Info));
+			return options;
+		}
+
+		private FileDownloader(List<XmlOption> options, string[] columnHeader, string pathText, string destinationFolder, bool folderSelect)
 		{
 			Button_EventHandler = new EventHandler(this.Button_Click);
 			TextBox_EventHandler = new EventHandler(this.TextBox_TextChanged);
 
-			emulatorOptions = setting.OptionArray;
+			emulatorOptions = options;
 			downloadPath = destinationFolder;
 
 			if (folderSelect)
 			{
 				pathLabel = Controls.AddLabel("Emulators Path", "Emulators Path :", "Specify the folder to download the emulators to.", 2, 8, 74, 208, 16, ContentAlignment.TopRight, FontStyle.Regular);
-				pathTextBox = Controls.AddTextBox(this.TextBox_EventHandler, "Emulators Path", setting.Default, "Destination Folder", 3, 224, 72, 188, 20, false);
+				pathTextBox = Controls.AddTextBox(this.TextBox_EventHandler, "Emulators Path", pathText, "Destination Folder", 3, 224, 72, 188, 20, false);
 				pathButton = Controls.AddButton(this.Button_EventHandler, "Emulators Path", "...", "Browse Folder", 4, 413, 70, 20, 24);
 			}
 
@@ -78,7 +124,7 @@ namespace SetupWizard
 			columnHeaderFilename.Width = 150;
 			columnHeaderDescription.Width = 220;
 
-			System.Windows.Forms.ListViewItem[] items = new ListViewItem[setting.OptionArray.Count];
+			System.Windows.Forms.ListViewItem[] items = new ListViewItem[emulatorOptions.Count];
 			int i = 0;
 			foreach (XmlOption option in emulatorOptions)
 			{
@@ -139,6 +185,8 @@ namespace SetupWizard
 		void TextBox_TextChanged(object sender, System.EventArgs e)
 		{
 			downloadPath = ((TextBox) sender).Text;
+			if (OnDownloadFolder != null)
+				OnDownloadFolder(downloadPath);
 		}
 
 		void downloadButton_Click(object sender, System.EventArgs e)
@@ -146,6 +194,9 @@ namespace SetupWizard
 			if (downloadStatus == DownloadStatus.Idle)
 			{
 				DownloadIndex = 0;
+				checkList = new bool[fileList.Items.Count];
+				for (int x = 0; x < checkList.Length; x++)
+					checkList[x] = fileList.Items[x].Checked;
 				if (this.JumpToNextCheckedItem())
 				{
 					this.DownloadFile();
@@ -253,6 +304,8 @@ namespace SetupWizard
 			else
 			{
 				Global.MainForm.EnableButtons();
+				if (OnDownloadComplete != null)
+					OnDownloadComplete(emuProfiles, checkList);
 			}
 		}
 

@@ -104,6 +104,39 @@ namespace SetupWizard
     }
 
     /// <summary>
+    /// Returns the names of the files whose extension is one of the given ones (".png", any case),
+    /// sorted by name, or an empty list if the folder cannot be read.
+    /// </summary>
+    public static List<string> GetFiles(string folder, params string[] extensions)
+    {
+      List<string> strFiles = new List<string>();
+      foreach (string file in GetFiles(folder, "*"))
+      {
+        foreach (string extension in extensions)
+        {
+          if (string.Compare(Path.GetExtension(file), extension, true) == 0)
+            strFiles.Add(file);
+        }
+      }
+      return strFiles;
+    }
+
+    /// <summary>
+    /// Loads the wizard's own settings (the emulator download folder) from CONFIG\SetupWizard.ini.
+    /// </summary>
+    public static void ReadSettings()
+    {
+      IniFile iniFile = new IniFile(Path.Combine(Settings.Folders.Config, "SetupWizard.ini"));
+      Settings.SetupWizard.EmuPath1 = iniFile.ReadValue("SetupWizard", "EmuPath1");
+    }
+
+    public static void WriteSettings()
+    {
+      IniFile iniFile = new IniFile(Path.Combine(Settings.Folders.Config, "SetupWizard.ini"));
+      iniFile.WriteValue("SetupWizard", "EmuPath1", Settings.SetupWizard.EmuPath1);
+    }
+
+    /// <summary>
     /// Same as GetFiles, but each name has its extension removed, so files that differ only by
     /// extension give duplicate entries.
     /// </summary>

@@ -436,7 +436,7 @@ namespace SetupWizard
         /// </summary>
         private void DrawHelp(XmlSetting setting, ref int tab, ref int top)
         {
-            if (!CheckRegistry.IsRegistered() && setting.RegOnly)
+            if (!CheckReg.IsRegistered() && setting.RegOnly)
             {
                 ControlArray.Add(Controls.AddPictureBox(new EventHandler(Help_Click), lockImage, setting.Name, setting.Description, tab++, 436, top - 2, 24, 24));
             }

@@ -19,7 +19,8 @@ namespace SetupWizard
 		private System.Windows.Forms.Label label1;
 		private System.Windows.Forms.Button btnCancel;
 		
-		public  int	JoyButton = -1;
+		public  int	JoyValue = -1;
+		public  string	JoyName = "";
 		private int	joyCount;
 		private System.Windows.Forms.Timer timerPollJoystick = new System.Windows.Forms.Timer();
 		private Device[] joyDevice = new Device[8];
@@ -47,6 +48,8 @@ namespace SetupWizard
 				i++;
 				if (i >= 8) break;
 			}
+			if (joyCount == 0)
+				label1.Text = "No Controller Found";
 
 			timerPollJoystick.Interval = 100;
 			timerPollJoystick.Tick += new EventHandler(timerPollJoystick_Tick);
@@ -136,10 +139,20 @@ namespace SetupWizard
 						{
 							if (buttons[b] != 0)
 							{
-								JoyButton = b;
-								StopTimer();
-								this.Close();
+								SetJoyValue(b, string.Format("Button {0}", b));
 							}
+						}
+						// Axes in the default range 0..65535: 200-203; POV in hundredths of degrees: 300-303.
+						if (state.X < 16384) SetJoyValue(200, "Left");
+						else if (state.X > 49151) SetJoyValue(201, "Right");
+						if (state.Y < 16384) SetJoyValue(202, "Up");
+						else if (state.Y > 49151) SetJoyValue(203, "Down");
+						switch (state.GetPointOfView()[0])
+						{
+							case 27000: SetJoyValue(300, "POV Left"); break;
+							case 9000: SetJoyValue(301, "POV Right"); break;
+							case 0: SetJoyValue(302, "POV Up"); break;
+							case 18000: SetJoyValue(303, "POV Down"); break;
 						}
 					}
 				}
@@ -148,6 +161,13 @@ namespace SetupWizard
 			{
 				MessageBox.Show(ex.Message);
 			}
+		}
+		private void SetJoyValue(int value, string name)
+		{
+			JoyValue = value;
+			JoyName = name;
+			StopTimer();
+			this.Close();
 		}
 		#endregion
 
