@@ -56,5 +56,17 @@ namespace GameEx
 					Console.WriteLine("Attract: " + (CurrentAttract ?? "none"));
 				}
 		}
+
+		// Playing one LWAX animation file for an LED event: it keeps the board ("<All>", "LEDWiz"
+		// or "PACDrive") and the file it was asked to play.
+		public string LWAXDevice;
+		public string LWAXFile;
+
+		public void PlayLWAX(string device, string fileName)
+		{
+			LWAXDevice = device;
+			LWAXFile = fileName;
+			Console.WriteLine("LWAX {0}: play {1}", device, fileName);
+		}
 	}
 }

@@ -14,7 +14,7 @@ using static Wizard;
 
 /// <summary>
 /// Issue 9's jobs on the shipped slot, emulator and theme pages; downloads come from a local HTTP
-/// server on 127.0.0.1:8000 (the definition's theme URL) that sends Content-Length.
+/// server on 127.0.0.1 (the definition's theme URL, pointed at a free port) that sends Content-Length.
 /// </summary>
 public class EmulatorTests : IDisposable
 {
@@ -60,7 +60,7 @@ public class EmulatorTests : IDisposable
         ZipFile.CreateFromDirectory(folder, zip);
         byte[] data = File.ReadAllBytes(zip);
         server = new HttpListener();
-        server.Prefixes.Add("http://127.0.0.1:8000/");
+        server.Prefixes.Add("http://" + Host + "/");
         server.Start();
         new Thread(() =>
         {
@@ -177,7 +177,7 @@ public class EmulatorTests : IDisposable
     public void EmulatorDownload_UnpacksIntoTheChosenFolder_ImportsIntoAnEmptySlot()
     {
         form = Start("[Emulator_1]\nStartPageName=Bravo\n");
-        Profile("Alpha", "StartPageName=Alpha\nSystem=Zeta\nDownloadURL=http://127.0.0.1:8000/alpha.zip\n");
+        Profile("Alpha", "StartPageName=Alpha\nSystem=Zeta\nDownloadURL=http://" + Host + "/alpha.zip\n");
         Profile("Bravo", "StartPageName=Bravo\n");
         Serve("alpha.zip", "Alpha", f => File.WriteAllText(Path.Combine(f, "alpha.exe"), "emulator"));
         string folder = Path.Combine(App, "EMULATORS");
@@ -220,8 +220,8 @@ public class EmulatorTests : IDisposable
     public void EmulatorDownload_FailedDownloadIsShownAndSkipped_ImportAsksBeforeOverwriting()
     {
         form = Start("[Emulator_1]\nStartPageName=Alpha\nRomPath=mine\n[Emulator_2]\nStartPageName=Charlie\n[Emulator_3]\nEnabled=False\n");
-        Profile("Alpha", "StartPageName=Alpha\nDownloadURL=http://127.0.0.1:8000/alpha.zip\n");
-        Profile("Bravo", "StartPageName=Bravo\nDownloadURL=http://127.0.0.1:8000/missing.zip\n");
+        Profile("Alpha", "StartPageName=Alpha\nDownloadURL=http://" + Host + "/alpha.zip\n");
+        Profile("Bravo", "StartPageName=Bravo\nDownloadURL=http://" + Host + "/missing.zip\n");
         Serve("alpha.zip", "Alpha", f => File.WriteAllText(Path.Combine(f, "alpha.exe"), "emulator"));
         GoTo(form, "Advanced", "Emulator Download");
         Find<TextBox>("Emulators Path").Text = Path.Combine(App, "EMULATORS");

@@ -16,6 +16,16 @@ public static class Wizard
     public static readonly string App = Application.StartupPath;
     public static readonly string Config = Path.Combine(App, "CONFIG");
     public static readonly string Ini = Path.Combine(Config, "GameEx.ini");
+    public static readonly string Host = "127.0.0.1:" + FreePort();
+
+    static int FreePort()
+    {
+        System.Net.Sockets.TcpListener probe = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
+        probe.Start();
+        int port = ((System.Net.IPEndPoint)probe.LocalEndpoint).Port;
+        probe.Stop();
+        return port;
+    }
 
     public static frmMain Start(string gameExIni)
     {
@@ -27,6 +37,9 @@ public static class Wizard
         }
         foreach (string file in new[] { "SetupWizard.xml", "CustomInput.ini" })
             File.Copy(Path.Combine(App, "data", file), Path.Combine(Config, file));
+        // The definition's download URLs point at this machine; the tests serve them on a free port.
+        string definition = Path.Combine(Config, "SetupWizard.xml");
+        File.WriteAllText(definition, File.ReadAllText(definition).Replace("127.0.0.1:8000", Host));
         File.WriteAllText(Ini, gameExIni);
         Global.VerifyText = "";
         Global.EmulatorIndex = Global.DaphneIndex = Global.HTMLAppsIndex = Global.ExternalAppsIndex = Global.RadioStationsIndex = Global.NewsFeedsIndex = 0;
