@@ -1,9 +1,3 @@
-Imports System.Configuration
-Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Reflection
-
 ''' <summary>
 ''' Starts the art-service stand-in once, on a free 127.0.0.1 port, and points the setting that
 ''' AmazonECSQuery reads in the host's .config (here the test runner's) at it.

@@ -1,11 +1,3 @@
-Imports System.Collections.Generic
-Imports System.IO
-Imports Amazon.ECS
-Imports Amazon.ECS.Model
-Imports Amazon.ECS.Query
-Imports Amazon.ECS.Samples
-Imports Xunit
-
 ''' <summary>
 ''' DArt and its REST client against the art-service stand-in (catalog.xml in the test's bin/).
 ''' </summary>

@@ -1,5 +1,3 @@
-Imports System.Collections.Generic
-
 Namespace Amazon.ECS.Model
 
 <System.Xml.Serialization.XmlTypeAttribute([Namespace] := "http://webservices.amazon.com/AWSECommerceService/2007-07-16")> _

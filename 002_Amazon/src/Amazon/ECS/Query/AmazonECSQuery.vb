@@ -1,15 +1,3 @@
-Imports System.Collections
-Imports System.Collections.Generic
-Imports System.Configuration
-Imports System.Globalization
-Imports System.IO
-Imports System.Net
-Imports System.Security.Cryptography
-Imports System.Text
-Imports System.Xml
-Imports System.Xml.Serialization
-Imports Amazon.ECS.Model
-
 Namespace Amazon.ECS.Query
 
 ''' <summary>
