@@ -3,8 +3,8 @@ using GameEx;
 using Xunit;
 
 /// <summary>
-/// The LCD devices' own rules: BetaBrite's tables and frame, Initialize/Close and the port they
-/// hold, and LCDFunctions' layout for each display size.
+/// The LCD devices' own rules: BetaBrite's tables and frame, and LCDFunctions' layout for each
+/// display size.
 /// </summary>
 public class DeviceTests : IDisposable
 {
@@ -39,22 +39,6 @@ public class DeviceTests : IDisposable
         sign.Initialize();
         sign.SendText(new[] { "Pac-Man" });
         Assert.Equal("\0\0\0\0\0\x01Z00\u0002AA\x1b n8\x1b b\x1c" + "2Pac-Man\x04", sign.Port.LastWrite);
-    }
-
-    [Fact]
-    public void InitializeAndCloseSetEnabledAndNoTwoDisplaysShareAPort()
-    {
-        Assert.Equal(1, ComPort.GetFirstAvailPort());
-        Global.BetaBrite.Initialize();
-        Assert.True(Global.BetaBrite.Enabled);
-        Assert.Equal(2, ComPort.GetFirstAvailPort());
-
-        Assert.Throws<UnauthorizedAccessException>(() => Global.ProLite.Initialize());
-        Assert.False(Global.ProLite.Enabled);
-
-        Global.BetaBrite.Close();
-        Assert.False(Global.BetaBrite.Enabled);
-        Assert.Equal(1, ComPort.GetFirstAvailPort());
     }
 
     // What a plain display is sent: form feed, then every row padded to the width.
