@@ -45,8 +45,7 @@ public class IniFile
         lines.Clear();
         try
         {
-            if (File.Exists(path))
-                lines.AddRange(File.ReadAllLines(path));
+            lines.AddRange(File.ReadAllLines(path));
         }
         catch { }
     }
@@ -279,7 +278,7 @@ public class IniFile
 
     public void Flush()
     {
-        if (!String.IsNullOrEmpty(path) && !File.Exists(path))
-            Save();
+        Load();
+        Save();
     }
 }

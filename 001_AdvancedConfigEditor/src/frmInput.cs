@@ -30,7 +30,7 @@ namespace AdvancedConfigEditor
                 BorderStyle = BorderStyle.Fixed3D,
                 Bounds = new Rectangle(10, 10, 260, 55)
             };
-            lblInfo.MouseDown += (s, e) => Take(MouseKey(e.Button));
+            lblInfo.MouseUp += (s, e) => Take(MouseKey(e.Button));
 
             var btnClear = new Button { Text = "Clear", Bounds = new Rectangle(110, 75, 75, 25), DialogResult = DialogResult.OK, TabStop = false };
             var btnCancel = new Button { Text = "Cancel", Bounds = new Rectangle(195, 75, 75, 25), DialogResult = DialogResult.Cancel, TabStop = false };

@@ -9,11 +9,11 @@ using System.Windows.Forms;
 
 namespace Microsoft.DirectX.DirectInput
 {
-	public enum DeviceClass { All = 0, Device = 1, Pointer = 2, Keyboard = 3, GameControl = 4 }
-	public enum EnumDevicesFlags { AllDevices = 0, AttachedOnly = 1 }
+	public enum DeviceClass { GameControl = 4 }
+	public enum EnumDevicesFlags { AttachedOnly = 1 }
 	[Flags]
-	public enum CooperativeLevelFlags { Exclusive = 1, NonExclusive = 2, Foreground = 4, Background = 8, NoWindowsKey = 16 }
-	public enum DeviceDataFormat { Mouse, Keyboard, Joystick }
+	public enum CooperativeLevelFlags { NonExclusive = 2, Background = 8 }
+	public enum DeviceDataFormat { Keyboard, Joystick }
 	/// <summary>DirectInput scan code (DIK_*); the keyboard state is indexed by it.</summary>
 	public enum Key { }
 
@@ -42,7 +42,7 @@ namespace Microsoft.DirectX.DirectInput
 		public static DeviceList GetDevices(DeviceClass deviceClass, EnumDevicesFlags flags)
 		{
 			List<DeviceInstance> list = new List<DeviceInstance>();
-			if (deviceClass == DeviceClass.GameControl || deviceClass == DeviceClass.All)
+			if (deviceClass == DeviceClass.GameControl)
 				list.AddRange(TestDevices.Controllers);
 			return new DeviceList(list);
 		}
@@ -68,7 +68,7 @@ namespace Microsoft.DirectX.DirectInput
 		public bool this[Key key] { get { return keys[(int)key]; } }
 	}
 
-	public class Device : IDisposable
+	public class Device
 	{
 		private readonly Guid guid;
 		private DeviceDataFormat format;
@@ -100,8 +100,6 @@ namespace Microsoft.DirectX.DirectInput
 			acquired = true;
 		}
 
-		public void Unacquire() { acquired = false; }
-
 		/// <summary>Takes the controller's current state; CurrentJoystickState returns the last one polled.</summary>
 		public void Poll()
 		{
@@ -118,8 +116,6 @@ namespace Microsoft.DirectX.DirectInput
 			Check(DeviceDataFormat.Keyboard);
 			return new KeyboardState((bool[])TestDevices.keys.Clone());
 		}
-
-		public void Dispose() { acquired = false; }
 
 		private JoystickState Joystick()
 		{

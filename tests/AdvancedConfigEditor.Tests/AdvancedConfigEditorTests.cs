@@ -152,8 +152,11 @@ public class AdvancedConfigEditorTests
             Call(f, "lvwProcessWait_ItemChanged", 0, 1, "notepad", "notepad");
             Assert.Equal(new[] { "", "emulator" }, new[] { Cell(f, "lvwProcessWait", 0), Cell(f, "lvwProcessWait", 1) });
 
+            // A click on a button cell opens the key dialog through the list's ItemChanged.
             AnswerKey(Keys.F5);
-            Call(f, "lvwJoyMapping_ItemChanged", 2, 1, "", "");
+            var joy = Get<ListViewEx>(f, "lvwJoyMapping");
+            var cell = joy.Items[2].SubItems[1].Bounds;
+            Call(joy, "OnMouseClick", new MouseEventArgs(MouseButtons.Left, 1, cell.X + 5, cell.Y + 5, 0));
             Assert.Equal("F5", Cell(f, "lvwJoyMapping", 2));
 
             // The combo cell: a click opens it over the cell, a choice is written into the cell.
@@ -174,9 +177,8 @@ public class AdvancedConfigEditorTests
 
             Get<CheckBox>(f, "chkMapBack").Checked = false;
             Call(f, "mnuExit_Click", null, EventArgs.Empty);
+            Assert.Equal("False", new IniFile(ini).ReadValue("General", "MapBack"));
         });
-
-        Assert.Equal("False", new IniFile(ini).ReadValue("General", "MapBack"));
     }
 
     [Fact]
@@ -187,6 +189,11 @@ public class AdvancedConfigEditorTests
 
         Run(new[] { ini }, f =>
         {
+            // Navigation keys are captured too, without modifiers.
+            AnswerKey(Keys.Tab | Keys.Shift);
+            Call(f, "lvwKeyboardReMap_ItemChanged", 1, 0, "", "");
+            Assert.Equal("Tab", Cell(f, "lvwKeyboardReMap", 1, 0));
+
             AnswerKey(Keys.None, "Cancel");
             Call(f, "lvwJoyMapping_ItemChanged", 0, 1, "Left", "Left");
             Assert.Equal("Left", Cell(f, "lvwJoyMapping", 0));
@@ -194,11 +201,6 @@ public class AdvancedConfigEditorTests
             AnswerKey(Keys.None, "Clear");
             Call(f, "lvwJoyMapping_ItemChanged", 0, 1, "Left", "Left");
             Assert.Equal("", Cell(f, "lvwJoyMapping", 0));
-
-            // Navigation keys are captured too, without modifiers.
-            AnswerKey(Keys.Tab | Keys.Shift);
-            Call(f, "lvwKeyboardReMap_ItemChanged", 1, 0, "", "");
-            Assert.Equal("Tab", Cell(f, "lvwKeyboardReMap", 1, 0));
         });
 
         Assert.Equal(new[] { "", "9" }, new[] { new IniFile(ini).ReadValue("JoyMapping", "Left"), new IniFile(ini).ReadValue("KeyboardReMap", "Remap_2_From_VK") });

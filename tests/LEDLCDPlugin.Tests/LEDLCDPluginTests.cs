@@ -117,6 +117,7 @@ public class LEDLCDPluginTests : IDisposable
             try
             {
             Assert.Equal(6, Get<TabControl>("tabPlugin").TabCount);
+            Assert.Equal(new[] { "LCD" }, Get<TabControl>("tabPlugin").TabPages.Cast<TabPage>().Where(p => p.Visible).Select(p => p.Text));
             Assert.Equal("BetaBrite", Get<ComboBox>("cboLCDDevice").Text);
             Assert.Equal("1", Get<ComboBox>("cboStopBits").Text);
             Assert.Equal(Controls.ControlArray.Length, Get<ListView>("lvwLEDInputMap").Items.Count);
@@ -230,6 +231,7 @@ public class LEDLCDPluginTests : IDisposable
         ListBox games = Get<ListBox>("lstGameName");
         ListView rows = Get<ListView>("lvwProfileEditor");
         games.SelectedIndex = 1;
+        rows.Focus();
         Select(rows, 1);
         rows.Items[1].Checked = true;
         Get<TextBox>("txtControlLabel").Text = "Fire, big";

@@ -23,6 +23,9 @@ public class IniFileTests
         Assert.Equal("", ini.ReadValue("General", "Missing"));
         Assert.Equal("", ini.ReadValue("Nope", "SnapPath"));
         Assert.Equal("", new IniFile(NewPath()).ReadValue("General", "SnapPath"));
+        // The programs' own backslash paths (under MONO_IOMAP=all).
+        Environment.CurrentDirectory = Path.GetDirectoryName(Path.GetDirectoryName(path));
+        Assert.Equal("C:\\Snaps", new IniFile("sub\\test.ini").ReadValue("General", "SnapPath"));
     }
 
     [Fact]
