@@ -27,7 +27,10 @@ public class EmulatorTests : IDisposable
         if (form != null && !form.IsDisposed)
             form.Dispose();
         if (server != null)
+        {
+            server.Stop(); // Mono's Close alone leaves IsListening true, and the serving loop would spin on
             server.Close();
+        }
         Settings.Files.DataMdb = dataMdb;
     }
 
