@@ -71,7 +71,8 @@ namespace GameEx
 			ini.WriteValue(section, "Enabled", enabled.ToString());
 			ini.WriteValue(section, "Secs", secs.ToString());
 			// Items removed since the last save are removed from the file too.
-			for (int i = 1; i <= Math.Max(items.Count, ini.EnumerateSectionKeys(section).Length); i++)
+			int stored = ini.EnumerateSectionKeys(section).Length;
+			for (int i = 1; i <= Math.Max(items.Count, stored); i++)
 				ini.WriteValue(section, "Item" + i, i <= items.Count ? items[i - 1] : null);
 		}
 

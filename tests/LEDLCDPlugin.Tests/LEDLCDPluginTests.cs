@@ -301,7 +301,7 @@ public class LEDLCDPluginTests : IDisposable
     [Fact]
     public void OptionsAreSavedAndRestored()
     {
-        File.WriteAllText(Path.Combine(Data, "LEDLCD.ini"), "[RandomSample]\nItem1=coin.wav\nItem2=boom.wav\n");
+        File.WriteAllText(Path.Combine(Data, "LEDLCD.ini"), "[RandomSample]\nItem1=coin.wav\nItem2=a.wav\nItem3=b.wav\nItem4=c.wav\nItem5=d.wav\nItem6=boom.wav\n");
         Directory.CreateDirectory(Path.Combine(Data, "Samples"));
         File.WriteAllText(Path.Combine(Data, "Samples", "boom.wav"), "RIFF");
         Open();
@@ -336,8 +336,11 @@ public class LEDLCDPluginTests : IDisposable
         }
         Get<ListBox>("lstRandomSpeech").SelectedIndex = 0;
         Call("butRandomSpeechRemove_Click");
-        Get<ListBox>("lstRandomSample").SelectedIndex = 0;
-        Call("butRandomSampleRemove_Click");
+        for (int i = 0; i < 5; i++)
+        {
+            Get<ListBox>("lstRandomSample").SelectedIndex = 0;
+            Call("butRandomSampleRemove_Click");
+        }
         Get<ListBox>("lstRandomSample").SelectedIndex = 0;
         Call("butRandomSampleTest_Click");
         Assert.Equal(Path.Combine(Data, "Samples", "boom.wav"), SoundOutput.Played.Single());
@@ -357,6 +360,7 @@ public class LEDLCDPluginTests : IDisposable
         Assert.Equal("45", Get<TextBox>("txtRandomSpeechSecs").Text);
         Assert.Equal(new[] { "Game over" }, Get<ListBox>("lstRandomSpeech").Items.Cast<string>());
         Assert.Equal(new[] { "boom.wav" }, Get<ListBox>("lstRandomSample").Items.Cast<string>());
+        Assert.DoesNotMatch("Item[2-6]=", File.ReadAllText(Path.Combine(Data, "LEDLCD.ini")));
     }
 
     [Fact]
