@@ -10,11 +10,6 @@ namespace GameEx
 	{
 		private static readonly string[] LCDSections = { "BetaBrite", "BPP440", "CrystalFontz631", "CrystalFontz632", "PJRC", "ProLite" };
 
-		private static LCDDevice[] LCDDevices()
-		{
-			return new LCDDevice[] { Global.BetaBrite, Global.BPP440, Global.CrystalFontz631, Global.CrystalFontz632, Global.PJRC, Global.ProLite };
-		}
-
 		public static void WriteConfig()
 		{
 			IniFile ini = new IniFile(Settings.File.Config);
@@ -35,7 +30,7 @@ namespace GameEx
 			ini.WriteValue("LEDWiz", "PulseSpeed", Global.LEDWiz.PulseSpeed.ToString());
 			ini.WriteValue("PACDrive", "Enabled", Global.PACDrive.Enabled.ToString());
 
-			LCDDevice[] devices = LCDDevices();
+			LCDDevice[] devices = Global.LCDDevices();
 			for (int i = 0; i < devices.Length; i++)
 			{
 				ini.WriteValue(LCDSections[i], "Enabled", devices[i].Enabled.ToString());
@@ -100,7 +95,7 @@ namespace GameEx
 			Global.LEDWiz.PulseSpeed = ReadInt(ini, "LEDWiz", "PulseSpeed", Global.LEDWiz.PulseSpeed, 1, 7);
 			Global.PACDrive.Enabled = ReadBool(ini, "PACDrive", "Enabled", Global.PACDrive.Enabled);
 
-			LCDDevice[] devices = LCDDevices();
+			LCDDevice[] devices = Global.LCDDevices();
 			for (int i = 0; i < devices.Length; i++)
 			{
 				LCDDevice d = devices[i];
@@ -123,9 +118,9 @@ namespace GameEx
 				string[] rgb = ini.ReadValue("Colors", LEDColor.ColorNames[i].Name).Split(',');
 				if (rgb.Length != 3)
 					continue;
-				LEDColor.ColorArray[i].R = Math.Max(0, Math.Min(49, Convert.StrToInt(rgb[0])));
-				LEDColor.ColorArray[i].G = Math.Max(0, Math.Min(49, Convert.StrToInt(rgb[1])));
-				LEDColor.ColorArray[i].B = Math.Max(0, Math.Min(49, Convert.StrToInt(rgb[2])));
+				LEDColor.ColorArray[i].R = Emulators.Intensity(rgb[0]);
+				LEDColor.ColorArray[i].G = Emulators.Intensity(rgb[1]);
+				LEDColor.ColorArray[i].B = Emulators.Intensity(rgb[2]);
 			}
 
 			Global.Speech.Enabled = ReadBool(ini, "Speech", "Enabled", Global.Speech.Enabled);

@@ -29,5 +29,11 @@ namespace GameEx
 		public static LEDAttract LEDAttract;
 		public static RandomSpeech RandomSpeech;
 		public static RandomSample RandomSample;
+
+		/// <summary>The six LCD and sign displays, in the form's order.</summary>
+		internal static LCDDevice[] LCDDevices()
+		{
+			return new LCDDevice[] { BetaBrite, BPP440, CrystalFontz631, CrystalFontz632, PJRC, ProLite };
+		}
 	}
 }

@@ -148,7 +148,7 @@ namespace GameEx
 			}
 		}
 
-		private static int Intensity(string value)
+		internal static int Intensity(string value)
 		{
 			return Math.Max(0, Math.Min(49, Convert.StrToInt(value)));
 		}

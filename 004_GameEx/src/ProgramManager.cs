@@ -56,7 +56,7 @@ namespace GameEx
 			Global.GameExFunctions.ReadEmulators();
 
 			// Open the displays stored as enabled.
-			foreach (LCDDevice lcd in new LCDDevice[] { Global.BetaBrite, Global.BPP440, Global.CrystalFontz631, Global.CrystalFontz632, Global.PJRC, Global.ProLite })
+			foreach (LCDDevice lcd in Global.LCDDevices())
 			{
 				try
 				{
@@ -76,7 +76,7 @@ namespace GameEx
 			Global.LEDAttract.StopAttractRandom();
 			Global.LEDWiz.SetLEDStateAll(false);
 			Global.PACDrive.SetLEDStateAll(false);
-			foreach (LCDDevice lcd in new LCDDevice[] { Global.BetaBrite, Global.BPP440, Global.CrystalFontz631, Global.CrystalFontz632, Global.PJRC, Global.ProLite })
+			foreach (LCDDevice lcd in Global.LCDDevices())
 				lcd.Close();
 			Global.MameManager.Dispose();
 		}

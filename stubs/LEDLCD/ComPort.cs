@@ -20,8 +20,7 @@ namespace GameEx
 
 		internal static bool InUse(int port)
 		{
-			foreach (LCDDevice lcd in new LCDDevice[] { Global.BetaBrite, Global.BPP440, Global.CrystalFontz631,
-				Global.CrystalFontz632, Global.PJRC, Global.ProLite })
+			foreach (LCDDevice lcd in Global.LCDDevices())
 				if (lcd != null && lcd.Port.IsOpen && lcd.Port.PortNum == port)
 					return true;
 			return false;

@@ -34,11 +34,6 @@ public class EmulatorTests : IDisposable
         Settings.Files.DataMdb = dataMdb;
     }
 
-    static string Read(string section, string key)
-    {
-        return new IniFile(Ini).ReadValue(section, key);
-    }
-
     static T Field<T>(object owner, string name)
     {
         return (T)owner.GetType().GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(owner);

@@ -27,6 +27,12 @@ public static class Wizard
         return port;
     }
 
+    /// <summary>A value of the main INI.</summary>
+    public static string Read(string section, string key)
+    {
+        return new IniFile(Ini).ReadValue(section, key);
+    }
+
     public static frmMain Start(string gameExIni)
     {
         foreach (string folder in new[] { Config, Path.Combine(App, "THEMES"), Path.Combine(App, "DATA") })

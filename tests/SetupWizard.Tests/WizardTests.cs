@@ -22,11 +22,6 @@ public class WizardTests : IDisposable
             form.Dispose();
     }
 
-    static string Read(string section, string key)
-    {
-        return new IniFile(Ini).ReadValue(section, key);
-    }
-
     [Fact]
     public void Start_NextBackAndQuestionJump_FinishSaves()
     {

@@ -14,8 +14,7 @@ namespace GameEx
 		public List<LCDDevice> GetDevices(string device)
 		{
 			string[] names = { "BetaBrite", "BPP-440", "CrystalFontz 631", "CrystalFontz 632/4", "PJRC", "ProLite" };
-			LCDDevice[] devices = { Global.BetaBrite, Global.BPP440, Global.CrystalFontz631, Global.CrystalFontz632,
-				Global.PJRC, Global.ProLite };
+			LCDDevice[] devices = Global.LCDDevices();
 			List<LCDDevice> list = new List<LCDDevice>();
 			for (int i = 0; i < names.Length; i++)
 				if ((device == "<All>" || device == names[i]) && devices[i].Enabled)

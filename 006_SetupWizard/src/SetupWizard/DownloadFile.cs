@@ -41,7 +41,7 @@ namespace SetupWizard
             // was. Example: 1024 of 4096 bytes gives 25.
             if (TotalBytes > 0)
             {
-                PercentProgress = System.Convert.ToInt32((BytesRead * 100) / TotalBytes);
+                PercentProgress = Convert.ToInt32((BytesRead * 100) / TotalBytes);
             }
         }
 

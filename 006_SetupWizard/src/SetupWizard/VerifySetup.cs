@@ -768,7 +768,7 @@ namespace SetupWizard
 			if (value == null)
 				return -1;
 
-			try { return System.Convert.ToInt32(value); }
+			try { return Convert.ToInt32(value); }
 			catch { }
 			return -1;
 		}

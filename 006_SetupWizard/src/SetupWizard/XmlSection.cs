@@ -1853,7 +1853,7 @@ namespace SetupWizard
         /// 300–303 are POV directions; any other value is shown as a button number. For example,
         /// 201 gives "Right" and 5 gives "Button 5".
         /// </summary>
-        private string GetJoyString(int joyValue)
+        internal static string GetJoyString(int joyValue)
         {
             switch (joyValue)
             {

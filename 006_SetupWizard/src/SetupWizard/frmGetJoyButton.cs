@@ -139,20 +139,20 @@ namespace SetupWizard
 						{
 							if (buttons[b] != 0)
 							{
-								SetJoyValue(b, string.Format("Button {0}", b));
+								SetJoyValue(b);
 							}
 						}
 						// Axes in the default range 0..65535: 200-203; POV in hundredths of degrees: 300-303.
-						if (state.X < 16384) SetJoyValue(200, "Left");
-						else if (state.X > 49151) SetJoyValue(201, "Right");
-						if (state.Y < 16384) SetJoyValue(202, "Up");
-						else if (state.Y > 49151) SetJoyValue(203, "Down");
+						if (state.X < 16384) SetJoyValue(200);
+						else if (state.X > 49151) SetJoyValue(201);
+						if (state.Y < 16384) SetJoyValue(202);
+						else if (state.Y > 49151) SetJoyValue(203);
 						switch (state.GetPointOfView()[0])
 						{
-							case 27000: SetJoyValue(300, "POV Left"); break;
-							case 9000: SetJoyValue(301, "POV Right"); break;
-							case 0: SetJoyValue(302, "POV Up"); break;
-							case 18000: SetJoyValue(303, "POV Down"); break;
+							case 27000: SetJoyValue(300); break;
+							case 9000: SetJoyValue(301); break;
+							case 0: SetJoyValue(302); break;
+							case 18000: SetJoyValue(303); break;
 						}
 					}
 				}
@@ -162,10 +162,10 @@ namespace SetupWizard
 				MessageBox.Show(ex.Message);
 			}
 		}
-		private void SetJoyValue(int value, string name)
+		private void SetJoyValue(int value)
 		{
 			JoyValue = value;
-			JoyName = name;
+			JoyName = XmlSection.GetJoyString(value);
 			StopTimer();
 			this.Close();
 		}
