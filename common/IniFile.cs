@@ -125,16 +125,20 @@ public class IniFile
         return -1;
     }
 
-    public string ReadValue(string Section, string Key)
+    /// <summary>The key's value, or null when the key is missing.</summary>
+    private string Find(string Section, string Key)
     {
-        if (Section == null || Key == null)
-            return "";
-        int i = FindKey(Section, Key);
+        int i = Section == null || Key == null ? -1 : FindKey(Section, Key);
         if (i < 0)
-            return "";
+            return null;
         string k, v;
         IsKeyLine(lines[i], out k, out v);
         return v;
+    }
+
+    public string ReadValue(string Section, string Key)
+    {
+        return Find(Section, Key) ?? "";
     }
 
     public void WriteValue(string Section, string Key, string Value)
@@ -235,9 +239,7 @@ public class IniFile
 
     public string ReadStringDefault(string Section, string Key, string Default)
     {
-        if (FindKey(Section, Key) < 0)
-            return Default;
-        return ReadValue(Section, Key);
+        return Find(Section, Key) ?? Default;
     }
 
     public bool ReadBooleanDefault(string Section, string Key, bool Default)

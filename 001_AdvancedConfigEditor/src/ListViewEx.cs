@@ -22,7 +22,6 @@ namespace AdvancedConfigEditor
         private readonly ComboBox combo = new ComboBox { DropDownStyle = ComboBoxStyle.DropDownList, Visible = false };
         private int comboRow;
         private int comboCol;
-        private int clicks;
 
         public event ItemChangedEventHandler ItemChanged;
 
@@ -92,20 +91,6 @@ namespace AdvancedConfigEditor
         private Rectangle ComboBounds(Rectangle cell)
         {
             return Parent.RectangleToClient(RectangleToScreen(cell));
-        }
-
-        protected override void OnMouseDown(MouseEventArgs e)
-        {
-            clicks = e.Clicks;
-            base.OnMouseDown(e);
-        }
-
-        protected override void OnItemCheck(ItemCheckEventArgs e)
-        {
-            if (!DoubleClickDoesCheck && clicks > 1)
-                e.NewValue = e.CurrentValue;
-
-            base.OnItemCheck(e);
         }
 
         protected override void OnMouseClick(MouseEventArgs e)

@@ -58,13 +58,14 @@ namespace ArtServer
 			try
 			{
 				string path = request.Url.AbsolutePath;
+				string image = Path.Combine(folder, "images", Path.GetFileName(path));
 				if (path == "/onca/xml" && request.HttpMethod == "GET")
 					body = Rest(request, ref status);
 				else if (path == "/onca/soap3" && request.HttpMethod == "POST")
 					body = Soap(request, ref status);
-				else if (path.StartsWith("/images/") && File.Exists(Path.Combine(folder, "images", Path.GetFileName(path))))
+				else if (path.StartsWith("/images/") && File.Exists(image))
 				{
-					body = File.ReadAllBytes(Path.Combine(folder, "images", Path.GetFileName(path)));
+					body = File.ReadAllBytes(image);
 					type = "image/png";
 				}
 				else
