@@ -67,8 +67,8 @@ public class IniFile
     private static string SectionName(string line)
     {
         string t = line.Trim();
-        if (t.StartsWith("[") && t.IndexOf(']') > 0)
-            return t.Substring(1, t.IndexOf(']') - 1).Trim();
+        if (t.StartsWith("[") && t.LastIndexOf(']') > 0)
+            return t.Substring(1, t.LastIndexOf(']') - 1).Trim();
         return null;
     }
 

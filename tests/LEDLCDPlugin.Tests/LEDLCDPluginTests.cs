@@ -219,7 +219,7 @@ public class LEDLCDPluginTests : IDisposable
     {
         string roms = Path.Combine(App, "CONFIG", "roms");
         Directory.CreateDirectory(roms);
-        foreach (string rom in new[] { "Zelda.nes", "Mario.nes", "readme.txt" })
+        foreach (string rom in new[] { "Zelda.nes", "Mario.nes", "Metroid (U) [!].nes", "readme.txt" })
             File.WriteAllText(Path.Combine(roms, rom), "");
         File.WriteAllText(Path.Combine(App, "CONFIG", "GameEx.ini"), "[Emulator_1]\nEnabled=True\nStartPageName=NES\nRomPath=" + roms +
             "\nROMFilter=*.nes\n[Emulator_2]\nEnabled=False\nStartPageName=Off\n");
@@ -253,7 +253,21 @@ public class LEDLCDPluginTests : IDisposable
         Select(rows, 1);
         Assert.Equal("Fire, big", Get<TextBox>("txtControlLabel").Text);
         Get<ComboBox>("cboSystem").Text = "NES";
-        Assert.Equal(new[] { "Default", "Mario", "Zelda" }, games.Items.Cast<string>());
+        Assert.Equal(new[] { "Default", "Mario", "Metroid (U) [!]", "Zelda" }, games.Items.Cast<string>());
+
+        // A game whose name holds ']' keeps one section, read back on reselecting and reopening.
+        games.SelectedIndex = 2;
+        Select(rows, 1);
+        rows.Items[1].Checked = true;
+        Get<TextBox>("txtControlLabel").Text = "Jump";
+        games.SelectedIndex = 1;
+        games.SelectedIndex = 2;
+        Assert.Equal("P1_BUTTON1|Jump|False|0|0|0|0|False", Row(rows.Items[1]));
+        Assert.Equal("[Metroid (U) [!]]\nP1_BUTTON1=Jump,False,0,0,0,0,False\n", Profile("NES"));
+        Open();
+        Get<ComboBox>("cboSystem").Text = "NES";
+        Get<ListBox>("lstGameName").SelectedIndex = 2;
+        Assert.Equal("P1_BUTTON1|Jump|False|0|0|0|0|False", Row(Get<ListView>("lvwProfileEditor").Items[1]));
     }
 
     [Fact]
