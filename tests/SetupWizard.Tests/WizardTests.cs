@@ -27,6 +27,15 @@ public class WizardTests : IDisposable
     {
         form = Start("");
         Assert.Equal("Welcome", Find<Label>("SectionName").Text);
+        // A click on a link hands its URL to the desktop's URL handler; the wizard stays up.
+        string opened = Path.Combine(App, "opened.url");
+        File.Delete(opened);
+        File.WriteAllText(opened + ".sh", "echo \"$1\" > '" + opened + "'\n");
+        Environment.SetEnvironmentVariable("BROWSER", "sh " + opened + ".sh");
+        typeof(Control).GetMethod("OnClick", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(Find<Label>("Download page"), new object[] { EventArgs.Empty });
+        for (int i = 0; i < 100 && !File.Exists(opened); i++)
+            System.Threading.Thread.Sleep(100);
+        Assert.Equal("http://" + Host + "/\n", File.ReadAllText(opened));
         Press(form, "butNext");
         Assert.Equal("General", Page(form));
         Find<TextBox>("Title").Text = "My Front End";

@@ -828,7 +828,14 @@ namespace SetupWizard
         {
             XmlOption option = GetOptionByName(((Control)sender).Name);
 
-            Process.Start(option.Url);
+            try
+            {
+                Process.Start(option.Url);
+            }
+            catch (System.ComponentModel.Win32Exception)
+            {
+                Process.Start("xdg-open", option.Url);
+            }
         }
 
         private void TextBox_TextChanged(object sender, EventArgs e)
