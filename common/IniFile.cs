@@ -50,7 +50,7 @@ public class IniFile
         catch { }
     }
 
-    private void Save()
+    private void Save(bool throwOnError = false)
     {
         if (String.IsNullOrEmpty(path))
             return;
@@ -61,7 +61,11 @@ public class IniFile
                 Directory.CreateDirectory(folder);
             File.WriteAllLines(path, lines.ToArray(), new UTF8Encoding(false));
         }
-        catch { }
+        catch
+        {
+            if (throwOnError)
+                throw;
+        }
     }
 
     private static string SectionName(string line)
@@ -278,9 +282,12 @@ public class IniFile
         WriteValue(Section, Key, Value.ToString(CultureInfo.InvariantCulture));
     }
 
+    /// <summary>
+    /// Writes the file once more; unlike the other writes, a failed write is thrown to the caller.
+    /// </summary>
     public void Flush()
     {
         Load();
-        Save();
+        Save(true);
     }
 }

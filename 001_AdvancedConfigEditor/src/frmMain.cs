@@ -206,12 +206,13 @@ namespace AdvancedConfigEditor
         }
 
         /// <summary>
-        /// Every close, including Exit, saves to the current file without asking. Errors are
-        /// swallowed.
+        /// Every close, including Exit, saves to the current file without asking. When that save
+        /// fails, the window stays open unless the user chooses to close without saving.
         /// </summary>
         private void frmMain_FormClosing(object sender, FormClosingEventArgs e)
         {
-            WriteConfig();
+            if (!WriteConfig())
+                e.Cancel = MessageBox.Show(this, "Close without saving?", Text, MessageBoxButtons.YesNo) != DialogResult.Yes;
         }
 
         #endregion
@@ -281,9 +282,9 @@ namespace AdvancedConfigEditor
                 lvwGamePadExit.AddComboBoxCell(-1, 1, new[]{ string.Empty, "True", "0" });
 
                 chkMouseMappingEnabled.Checked = xIni.ReadBooleanDefault("MouseMapping", "MouseMappingEnabled", false);
-                // The trackbar accepts 0 to 20. A stored value outside that range throws and ends
-                // the load here, so the block key and remap lists are not rebuilt.
-                trkMouseSpeed.Value = xIni.ReadIntegerDefault("MouseMapping", "MouseSpeed", 0);
+                // The trackbar accepts 0 to 20, so a stored value outside that range is brought to
+                // the nearest end rather than ending the load here.
+                trkMouseSpeed.Value = Math.Max(trkMouseSpeed.Minimum, Math.Min(trkMouseSpeed.Maximum, xIni.ReadIntegerDefault("MouseMapping", "MouseSpeed", 0)));
 
                 chkBlockKeysEnabled.Checked = xIni.ReadBooleanDefault("BlockKeys", "Enabled", false);
 
@@ -327,13 +328,13 @@ namespace AdvancedConfigEditor
             }
         }
 
-        private void WriteConfig()
+        private bool WriteConfig()
         {
             try
             {
                 // With no file chosen nothing is written.
                 if (string.IsNullOrEmpty(Settings.Files.Ini))
-                    return;
+                    return true;
 
                 IniFile xIni = new IniFile(Settings.Files.Ini);
 
@@ -389,9 +390,12 @@ namespace AdvancedConfigEditor
 
                 xIni.Flush();
             }
-            catch
+            catch (Exception ex)
             {
+                MessageBox.Show(this, ex.Message, "Save", MessageBoxButtons.OK, MessageBoxIcon.Error);
+                return false;
             }
+            return true;
         }
         #endregion
 

@@ -239,7 +239,8 @@ namespace GameEx
 		private void tabProfileEditor_Enter(object sender, EventArgs e)
 		{
 			lstGameName.SelectedIndices.Clear();
-			lstGameName.SelectedIndices.Add(0);
+			if (lstGameName.Items.Count > 0)
+				lstGameName.SelectedIndices.Add(0);
 		}
 
 		// Run when the page is selected: Mono raises a page's Enter at every focus change inside
@@ -306,7 +307,7 @@ namespace GameEx
 
 		private void txtLCDLabel_TextChanged(object sender, System.EventArgs e)
 		{
-			// This assumes a row in lvwProfileEditor is selected.
+			if (lvwProfileEditor.SelectedIndices.Count == 0) return;
 			int selIndex = lvwProfileEditor.SelectedItems[0].Index;
 			lvwProfileEditor.Items[selIndex].SubItems[1].Text = txtControlLabel.Text;
 			
@@ -344,6 +345,7 @@ namespace GameEx
 
 		private void trkSingle_Scroll(object sender, System.EventArgs e)
 		{
+			if (lvwProfileEditor.SelectedIndices.Count == 0) return;
 			int selIndex = lvwProfileEditor.SelectedItems[0].Index;
 			lvwProfileEditor.Items[selIndex].SubItems[3].Text = trkSingle.Value.ToString();
 
@@ -352,6 +354,7 @@ namespace GameEx
 
 		private void trkRed_Scroll(object sender, System.EventArgs e)
 		{
+			if (lvwProfileEditor.SelectedIndices.Count == 0) return;
 			int selIndex = lvwProfileEditor.SelectedItems[0].Index;
 			lvwProfileEditor.Items[selIndex].SubItems[4].Text = trkRed.Value.ToString();
 			
@@ -360,6 +363,7 @@ namespace GameEx
 
 		private void trkGreen_Scroll(object sender, System.EventArgs e)
 		{
+			if (lvwProfileEditor.SelectedIndices.Count == 0) return;
 			int selIndex = lvwProfileEditor.SelectedItems[0].Index;
 			lvwProfileEditor.Items[selIndex].SubItems[5].Text = trkGreen.Value.ToString();
 			
@@ -368,6 +372,7 @@ namespace GameEx
 
 		private void trkBlue_Scroll(object sender, System.EventArgs e)
 		{
+			if (lvwProfileEditor.SelectedIndices.Count == 0) return;
 			int selIndex = lvwProfileEditor.SelectedItems[0].Index;
 			lvwProfileEditor.Items[selIndex].SubItems[6].Text = trkBlue.Value.ToString();
 			
@@ -376,6 +381,7 @@ namespace GameEx
 
 		private void chkLEDState_CheckedChanged(object sender, System.EventArgs e)
 		{
+			if (lvwProfileEditor.SelectedIndices.Count == 0) return;
 			int selIndex = lvwProfileEditor.SelectedItems[0].Index;
 			lvwProfileEditor.Items[selIndex].SubItems[2].Text = chkLEDState.Checked.ToString();
 			
@@ -384,6 +390,7 @@ namespace GameEx
 
 		private void chkAlwaysActive_CheckedChanged(object sender, System.EventArgs e)
 		{
+			if (lvwProfileEditor.SelectedIndices.Count == 0) return;
 			int selIndex = lvwProfileEditor.SelectedItems[0].Index;
 			lvwProfileEditor.Items[selIndex].SubItems[7].Text = chkAlwaysActive.Checked.ToString();
 			
@@ -508,6 +515,7 @@ namespace GameEx
 
 		private void cboInputDevice_SelectedIndexChanged(object sender, System.EventArgs e)
 		{
+			if (lvwLEDInputMap.SelectedIndices.Count == 0) return;
 			int selIndex = lvwLEDInputMap.SelectedItems[0].Index;
 			string value = cboInputDevice.Text;
 			Global.InputMaps.InputMap[selIndex].Device = value;
@@ -520,6 +528,7 @@ namespace GameEx
 
 		private void nudLEDId_ValueChanged(object sender, System.EventArgs e)
 		{
+			if (lvwLEDInputMap.SelectedIndices.Count == 0) return;
 			int selIndex = lvwLEDInputMap.SelectedItems[0].Index;
 			string value = nudLEDId.Value.ToString();
 			Global.InputMaps.InputMap[selIndex].Id = Convert.StrToInt(value);
@@ -589,6 +598,7 @@ namespace GameEx
 
 		private void cboLEDType_SelectedIndexChanged(object sender, System.EventArgs e)
 		{
+			if (lvwLEDInputMap.SelectedIndices.Count == 0) return;
 			int selIndex = lvwLEDInputMap.SelectedItems[0].Index;
 			string value = cboLEDType.Text;
 			SetLEDInputState();
@@ -599,6 +609,7 @@ namespace GameEx
 
 		private void nudSingle_ValueChanged(object sender, System.EventArgs e)
 		{
+			if (lvwLEDInputMap.SelectedIndices.Count == 0) return;
 			int selIndex = lvwLEDInputMap.SelectedItems[0].Index;
 			string value = nudSingle.Value.ToString();
 			Global.InputMaps.InputMap[selIndex].Single = Convert.StrToInt(value);
@@ -608,6 +619,7 @@ namespace GameEx
 
 		private void nudRed_ValueChanged(object sender, System.EventArgs e)
 		{
+			if (lvwLEDInputMap.SelectedIndices.Count == 0) return;
 			int selIndex = lvwLEDInputMap.SelectedItems[0].Index;
 			string value = nudRed.Value.ToString();
 			Global.InputMaps.InputMap[selIndex].Red = Convert.StrToInt(value);
@@ -617,6 +629,7 @@ namespace GameEx
 
 		private void nudGreen_ValueChanged(object sender, System.EventArgs e)
 		{
+			if (lvwLEDInputMap.SelectedIndices.Count == 0) return;
 			int selIndex = lvwLEDInputMap.SelectedItems[0].Index;
 			string value = nudGreen.Value.ToString();
 			Global.InputMaps.InputMap[selIndex].Green = Convert.StrToInt(value);
@@ -626,6 +639,7 @@ namespace GameEx
 
 		private void nudBlue_ValueChanged(object sender, System.EventArgs e)
 		{
+			if (lvwLEDInputMap.SelectedIndices.Count == 0) return;
 			int selIndex = lvwLEDInputMap.SelectedItems[0].Index;
 			string value = nudBlue.Value.ToString();
 			Global.InputMaps.InputMap[selIndex].Blue = Convert.StrToInt(value);
@@ -635,6 +649,7 @@ namespace GameEx
 
 		private void butAddInputCode_Click(object sender, System.EventArgs e)
 		{
+			if (lvwLEDInputMap.SelectedIndices.Count == 0) return;
 			int selIndex = lvwLEDInputMap.SelectedItems[0].Index;
 			string value = lstInputCodes.Text;
 			Global.InputMaps.InputMap[selIndex].InputCodes.Add(value);
@@ -643,6 +658,7 @@ namespace GameEx
 
 		private void butClearInputCodes_Click(object sender, System.EventArgs e)
 		{
+			if (lvwLEDInputMap.SelectedIndices.Count == 0) return;
 			int selIndex = lvwLEDInputMap.SelectedItems[0].Index;
 			Global.InputMaps.InputMap[selIndex].InputCodes.Clear();
 			lvwLEDInputMap.Items[selIndex].SubItems[8].Text = ""; 

@@ -71,7 +71,7 @@ namespace PluginManager
         [DllImport("Invoke", EntryPoint = "InvokeFunc", CharSet = CharSet.Unicode)]
         public static extern bool Plugin_Event_ScreenSaver(IntPtr ptrFunc, Int32 Type);
         [DllImport("Invoke", EntryPoint = "InvokeFunc", CharSet = CharSet.Unicode)]
-        public static extern bool Plugin_Event_Favourites(IntPtr ptrFunc, IntPtr GameInfo);
+        public static extern bool Plugin_Event_Favourites(IntPtr ptrFunc, Int32 Type, IntPtr GameInfo);
         [DllImport("Invoke", EntryPoint = "InvokeFunc", CharSet = CharSet.Unicode)]
         public static extern IntPtr Plugin_App_GetEvent(IntPtr ptrFunc);
         [DllImport("Invoke", EntryPoint = "InvokeFunc", CharSet = CharSet.Unicode)]
@@ -416,7 +416,7 @@ namespace PluginManager
             // Same short-lived struct copy as Initialize.
             IntPtr lpStruct = Marshal.AllocCoTaskMem(Marshal.SizeOf(typeof(Plugin.Game_Info)));
             Marshal.StructureToPtr(GameInfo, lpStruct, false);
-            bool ret = NativePlugin.Plugin_Event_Favourites(this.ptr_Event_Favourites, lpStruct);
+            bool ret = NativePlugin.Plugin_Event_Favourites(this.ptr_Event_Favourites, Type, lpStruct);
             Marshal.DestroyStructure(lpStruct, typeof(Plugin.Game_Info));
             Marshal.FreeCoTaskMem(lpStruct);
             return ret;
@@ -520,14 +520,16 @@ namespace PluginManager
 
         /// <summary>
         /// Shutdown must come before FreeLibrary, because ptr_Dispose points into the module that
-        /// FreeLibrary unloads. The disposed flag makes repeated Dispose calls do nothing, so the
-        /// plugin is shut down and the module freed at most once.
+        /// FreeLibrary unloads. It is skipped when the library did not load or has no Dispose
+        /// export. The disposed flag makes repeated Dispose calls do nothing, so the plugin is shut
+        /// down and the module freed at most once.
         /// </summary>
         void Dispose(bool disposing)
         {
             if (!this.disposed)
             {
-                this.Shutdown();
+                if (this.ptr_Dispose != IntPtr.Zero)
+                    this.Shutdown();
                 NativePlugin.FreeLibrary(m_dll);
             }
             this.disposed = true;

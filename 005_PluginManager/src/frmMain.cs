@@ -397,8 +397,6 @@ namespace PluginManager
                         Assembly a = Assembly.LoadFrom(plugin.FileName);
                         Type type = a.GetType("GameEx.Plugin");
                         object obj = Activator.CreateInstance(type);
-                        // Any failure in a plugin's Configure is swallowed, so the user sees
-                        // nothing.
                         InvokeMethod(obj, "Configure", null);
                         break;
                     case PluginType.Native:
@@ -409,7 +407,11 @@ namespace PluginManager
                         break;
                 }
             }
-            catch (Exception) { }
+            catch (Exception ex)
+            {
+                // A plugin that fails to load or to configure is reported, with its own error.
+                MessageBox.Show(this, (ex.InnerException ?? ex).Message, "Configure", MessageBoxButtons.OK, MessageBoxIcon.Error);
+            }
         }
 
         private void btnExit_Click(object sender, EventArgs e)

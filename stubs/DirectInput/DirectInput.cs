@@ -100,6 +100,10 @@ namespace Microsoft.DirectX.DirectInput
 			acquired = true;
 		}
 
+		public void Unacquire() { acquired = false; }
+
+		public void Dispose() { acquired = false; }
+
 		/// <summary>Takes the controller's current state; CurrentJoystickState returns the last one polled.</summary>
 		public void Poll()
 		{

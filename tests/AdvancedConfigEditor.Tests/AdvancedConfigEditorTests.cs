@@ -175,6 +175,19 @@ public class AdvancedConfigEditorTests
                 saved.ReadValue("General", "Enabled"), saved.ReadValue("General", "KeysToSendOnExit"), saved.ReadValue("General", "Process1"),
                 saved.ReadValue("General", "Process2"), saved.ReadValue("JoyMapping", "Right"), saved.ReadValue("GamePadExit", "Left") });
 
+            // While another program holds the file, Save says so, and Exit asks before dropping the edits.
+            using (new FileStream(ini, FileMode.Open, FileAccess.ReadWrite, FileShare.None))
+            {
+                string said = null;
+                When(d => d.Modal, d => { said = d.Text; d.DialogResult = DialogResult.OK; });
+                Call(f, "mnuSave_Click", null, EventArgs.Empty);
+                Assert.Equal("Save", said);
+                When(d => d.Modal && d.Text == "Save", d => d.DialogResult = DialogResult.OK);
+                When(d => d.Modal && d.Text == f.Text, d => d.DialogResult = DialogResult.No);
+                Call(f, "mnuExit_Click", null, EventArgs.Empty);
+                Assert.True(f.Visible);
+            }
+
             Get<CheckBox>(f, "chkMapBack").Checked = false;
             Call(f, "mnuExit_Click", null, EventArgs.Empty);
             Assert.Equal("False", new IniFile(ini).ReadValue("General", "MapBack"));
@@ -214,7 +227,7 @@ public class AdvancedConfigEditorTests
         string second = Path.Combine(dir, "Second.ini");
         string copy = Path.Combine(dir, "Copy.ini");
         File.WriteAllText(first, "[General]\nMapBack=False\n");
-        File.WriteAllText(second, Sample);
+        File.WriteAllText(second, Sample.Replace("MouseSpeed=7", "MouseSpeed=30"));
 
         Run(new[] { first }, f =>
         {
@@ -224,6 +237,8 @@ public class AdvancedConfigEditorTests
             Call(f, "mnuOpen_Click", null, EventArgs.Empty);
             Assert.Equal("Second", Get<ToolStripStatusLabel>(f, "toolStripStatusLabel1").Text);
             Assert.True(Get<CheckBox>(f, "chkMapBack").Checked);
+            // A mouse speed past the bar's end shows at the end, and the lists after it still load.
+            Assert.Equal(20, Get<TrackBar>(f, "trkMouseSpeed").Value);
             Assert.Equal("B", Cell(f, "lvwKeyboardReMap", 0));
             Assert.Equal(20, Get<ListView>(f, "lvwJoyMapping").Items.Count);
 

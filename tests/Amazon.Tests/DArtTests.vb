@@ -17,7 +17,7 @@ Public Class DArtTests
         Dim art As New DArt()
 
         art.DownloadArt("Music", Path.Combine(out, "cover.png"), "Harbour Songs (Live)", "Northern Lights")
-        art.DownloadArt("Music", Path.Combine(out, "none.png"), "Unknown Song", "Northern Lights")
+        art.DownloadArt("Music", Path.Combine(out, "none.png"), "Unknown Song", "Nobody Known")
 
         Assert.Equal(ArtService.Image("B000HARBOR-L.png"), File.ReadAllBytes(Path.Combine(out, "cover.png")))
         Assert.False(File.Exists(Path.Combine(out, "none.png")))

@@ -205,6 +205,9 @@ public class LEDLCDPluginTests : IDisposable
         Assert.False(Global.LEDWiz.GetLEDState(1, 3));
         map.Items[3].Checked = false;
         Assert.False(Global.LEDWiz.GetLEDState(1, 4));
+        // A click on empty space leaves no row selected: the editors then change no row.
+        map.SelectedIndices.Clear();
+        Get<NumericUpDown>("nudSingle").Value = 3;
 
         Reopen();
         map = Get<ListView>("lvwLEDInputMap");
@@ -243,6 +246,10 @@ public class LEDLCDPluginTests : IDisposable
         Assert.Equal("[pacman]\nP1_BUTTON1=Fire, big,True,30,0,0,0,False\n", Profile("MAME"));
         Assert.Equal(30, Global.LEDWiz.GetLEDIntensity(1, 2));
         Assert.True(Global.LEDWiz.GetLEDState(1, 2));
+        rows.SelectedIndices.Clear();
+        Get<TextBox>("txtControlLabel").Text = "Lost";
+        Raise(Get<TrackBar>("trkSingle"), "OnScroll");
+        Assert.Equal("[pacman]\nP1_BUTTON1=Fire, big,True,30,0,0,0,False\n", Profile("MAME"));
 
         games.SelectedIndex = 2;
         Assert.False(rows.Items[1].Checked);

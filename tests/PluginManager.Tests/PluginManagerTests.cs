@@ -150,5 +150,11 @@ public class PluginManagerTests : IDisposable
         list.Items[2].Selected = true;
         Invoke("btnConfigure_Click");
         Assert.True(File.Exists(Path.Combine(Plugins, "native.configured")));
+
+        // The favourites event tells the native plugin whether the game was added or removed.
+        Type native = typeof(frmMain).Assembly.GetType("PluginManager.NativePlugin");
+        using (IDisposable plugin = (IDisposable)Activator.CreateInstance(native, Path.Combine(Plugins, "D_Native.dll")))
+            native.GetMethod("Event_Favourites").Invoke(plugin, new object[] { (int)Plugin.Favourites_Type.Add, new Plugin.Game_Info() });
+        Assert.True(File.Exists(Path.Combine(Plugins, "added.favourite")));
     }
 }

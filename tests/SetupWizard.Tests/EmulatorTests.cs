@@ -14,7 +14,7 @@ using static Wizard;
 
 /// <summary>
 /// Issue 9's jobs on the shipped slot, emulator and theme pages; downloads come from a local HTTP
-/// server on 127.0.0.1 (the definition's theme URL, pointed at a free port) that sends Content-Length.
+/// server on 127.0.0.1 (the definition's theme URL, pointed at a free port), with or without Content-Length.
 /// </summary>
 public class EmulatorTests : IDisposable
 {
@@ -46,7 +46,7 @@ public class EmulatorTests : IDisposable
     }
 
     /// <summary>Zips what fill puts in a folder and serves it at /name; any other file is not found.</summary>
-    void Serve(string name, string subFolder, Action<string> fill)
+    void Serve(string name, string subFolder, Action<string> fill, bool sendLength = true)
     {
         string folder = Path.Combine(App, "zip");
         if (Directory.Exists(folder))
@@ -71,7 +71,8 @@ public class EmulatorTests : IDisposable
                         c.Response.StatusCode = 404;
                     else
                     {
-                        c.Response.ContentLength64 = data.Length;
+                        if (sendLength)
+                            c.Response.ContentLength64 = data.Length;
                         c.Response.OutputStream.Write(data, 0, data.Length);
                     }
                     c.Response.Close();
@@ -164,11 +165,14 @@ public class EmulatorTests : IDisposable
         Answer(DialogResult.Yes, () => click("butClear"));
         Assert.Equal("", Read("Emulator_3", "StartPageName"));
         Assert.Equal("", slots.Items[2].SubItems[1].Text);
+        // Slot 1 has no System, so the sort leaves it in place and fills the slots after it.
+        new IniFile(Ini).WriteValue("Emulator_1", "System", null);
+        new IniFile(Ini).WriteValueArrayList("Emulator_3", new List<IniKey> { new IniKey("StartPageName", "Delta"), new IniKey("System", "Acorn") });
         InputTests.OnDialog<frmEmuSort>(d => { d.Controls.OfType<RadioButton>().Single(r => r.Text == "System").Checked = true; d.AcceptButton.PerformClick(); },
             () => click("butSort"));
-        Assert.Equal(new[] { "Bravo", "Alpha" }, new[] { 1, 2 }.Select(n => Read("Emulator_" + n, "StartPageName")));
-        Assert.Equal(new[] { "Bravo", "Alpha" }, new[] { 0, 1 }.Select(n => slots.Items[n].SubItems[1].Text));
-        Assert.Equal(new[] { "1", "3", "2" }, File.ReadAllLines(table).Select(l => l.Split('\t')[0]));
+        Assert.Equal(new[] { "Alpha", "Delta", "Bravo" }, new[] { 1, 2, 3 }.Select(n => Read("Emulator_" + n, "StartPageName")));
+        Assert.Equal(new[] { "Alpha", "Delta", "Bravo" }, new[] { 0, 1, 2 }.Select(n => slots.Items[n].SubItems[1].Text));
+        Assert.Equal(new[] { "3", "2", "1" }, File.ReadAllLines(table).Select(l => l.Split('\t')[0]));
     }
 
     [Fact]
@@ -197,7 +201,7 @@ public class EmulatorTests : IDisposable
     public void ThemeDownload_UnpacksIntoThemes_SelectorShowsPreviewAndSavesTheTheme()
     {
         form = Start("[General]\nTheme=Old\n");
-        Serve("TestTheme.zip", "TestTheme", f => { using (Bitmap snap = new Bitmap(8, 8)) snap.Save(Path.Combine(f, "snap.png")); });
+        Serve("TestTheme.zip", "TestTheme", f => { using (Bitmap snap = new Bitmap(8, 8)) snap.Save(Path.Combine(f, "snap.png")); }, false);
         GoTo(form, "Advanced", "Theme Download");
         ListView list = Find<ListView>("EmulatorList");
         Assert.Equal(new[] { "TestTheme" }, list.Items.Cast<ListViewItem>().Select(i => i.SubItems[1].Text));

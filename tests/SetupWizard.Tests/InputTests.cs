@@ -119,6 +119,29 @@ public class InputTests : IDisposable
                 Assert.Equal(c.Item5, dialog.JoyName);
             }
         }
+
+        // The controller is unplugged while the dialog waits: one error box, not one per poll.
+        using (frmGetJoyButton dialog = new frmGetJoyButton("Fire"))
+        {
+            TestDevices.Reset();
+            int boxes = 0, ticks = 0;
+            Timer timer = new Timer { Interval = 100 };
+            timer.Tick += (s, e) =>
+            {
+                Form box = Application.OpenForms.Cast<Form>().FirstOrDefault(f => f.Modal && f != dialog);
+                if (box != null)
+                {
+                    boxes++;
+                    box.DialogResult = DialogResult.OK;
+                }
+                if (++ticks == 10)
+                    dialog.Close();
+            };
+            timer.Start();
+            dialog.ShowDialog();
+            timer.Dispose();
+            Assert.Equal(1, boxes);
+        }
     }
 
     [Fact]

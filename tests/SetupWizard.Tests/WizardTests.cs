@@ -160,6 +160,9 @@ public class WizardTests : IDisposable
         Assert.Same(image("lockImage"), Find<PictureBox>("Advanced Config").Image);
         Assert.Same(image("helpImage"), Find<PictureBox>("System").Image);
         Assert.Equal("Help Text|System emulated.", Answer(DialogResult.OK, () => Handler(form, "Help_Click", Find<PictureBox>("System"))));
+        // A word as long as the line, or one longer, is broken there.
+        Assert.Equal("abcde" + Environment.NewLine, WordWrap.Wrap("abcde", 5));
+        Assert.Equal("abcde" + Environment.NewLine + "f", WordWrap.Wrap("abcdef", 5));
     }
     [Fact]
     public void MameFolder_FillsNewestMameExeAndOnlyExistingSubFolders()

@@ -662,13 +662,19 @@ namespace SetupWizard
 		{
 			IniFile iniFile = new IniFile(Settings.Files.GameExIni);
 
-			// IniArray is indexed by the old 0-based slot, and loopValue is the new position.
+			// IniArray is indexed by the old 0-based slot, and loopValue is the position in the sorted list.
 			int sourceEmulator = EmuSortArray[loopValue].OldPos;
 
-			this.SrcArray[ loopValue ] = sourceEmulator + 1;
-			this.DestArray[ loopValue ] = loopValue + 1;
+			// Slots whose key is empty were not saved in pass one and keep their emulator, so the
+			// sorted ones fill the free slots around them.
+			int destEmulator = loopValue == 0 ? 0 : this.DestArray[ loopValue - 1 ];
+			while (iniFile.EnumerateSectionKeys(string.Format("Emulator_{0}", destEmulator + 1)).Length > 0)
+				destEmulator++;
 
-			string destSection = string.Format("Emulator_{0}", loopValue + 1);
+			this.SrcArray[ loopValue ] = sourceEmulator + 1;
+			this.DestArray[ loopValue ] = destEmulator + 1;
+
+			string destSection = string.Format("Emulator_{0}", destEmulator + 1);
 				
 			this.ClearEmulator(destSection);
 
@@ -843,8 +849,10 @@ namespace SetupWizard
 		{
 			IniFile iniFile = new IniFile(Settings.Files.GameExIni);
 			// The theme is saved only from Dispose(true), so a page that is never disposed keeps
-			// the old theme.
-			iniFile.WriteValue("General", "Theme", this.themeComboBox.Text);
+			// the old theme. An empty box (no THEMES folder, or the stored theme not found there)
+			// keeps it too.
+			if (this.themeComboBox.Text != "")
+				iniFile.WriteValue("General", "Theme", this.themeComboBox.Text);
 		}
 
 		private System.Drawing.Bitmap themeImage = null;

@@ -81,56 +81,61 @@ namespace SetupWizard
                 finally
                 {
                     // Each resource is closed and then set to null, so the later StopDownload call
-                    // skips anything already released.
+                    // skips anything already released. The thread is ending here, so it is only let
+                    // go: aborting itself would end this block before the StopDownload call. Each
+                    // field is read once for its call, as StopDownload may release it meanwhile.
                     if (webResponse != null)
                     {
-                        webResponse.Close();
+                        webResponse?.Close();
                         webResponse = null;
                     }
                     if (strResponse != null)
                     {
-                        strResponse.Close();
+                        strResponse?.Close();
                         strResponse = null;
                     }
                     if (strLocal != null)
                     {
-                        strLocal.Close();
+                        strLocal?.Close();
                         strLocal = null;
                     }
                     if (thrDownload != null)
                     {
-                        thrDownload.Abort();
                         thrDownload = null;
                     }
                 }
             }
             StopDownload();
+            // The whole file is in and closed, also when the server sent no size to count up to 100.
+            if (MessageError == null)
+                PercentProgress = 100;
         }
 
         /// <summary>
         /// Releases whatever is still open. It can be called more than once, because each released
-        /// field is set to null.
+        /// field is set to null; each field is read once for its call, as the download thread may
+        /// release it meanwhile.
         /// </summary>
         public void StopDownload()
         {
             if (webResponse != null)
             {
-                webResponse.Close();
+                webResponse?.Close();
                 webResponse = null;
             }
             if (strResponse != null)
             {
-                strResponse.Close();
+                strResponse?.Close();
                 strResponse = null;
             }
             if (strLocal != null)
             {
-                strLocal.Close();
+                strLocal?.Close();
                 strLocal = null;
             }
             if (thrDownload != null)
             {
-                thrDownload.Abort();
+                thrDownload?.Abort();
                 thrDownload = null;
             }
         }
@@ -156,7 +161,8 @@ namespace SetupWizard
         {
             get
             {
-                return thrDownload.ThreadState;
+                // A download that has ended has let its thread go, and reads as stopped.
+                return thrDownload?.ThreadState ?? ThreadState.Stopped;
             }
         }
         public int PercentComplete

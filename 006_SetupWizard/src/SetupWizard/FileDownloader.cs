@@ -358,6 +358,7 @@ namespace SetupWizard
 			this.DisplayStatus();
 			if (LaunchFile(Path.Combine(Path.GetTempPath(), GetFileNameFromURL(GetCurrentOption().Url))) == false)
 			{
+				this.DisplayStatus();
 				progressBar.Value = 0;
 				this.DownloadNextFile();
 			}

@@ -98,7 +98,9 @@ namespace SetupWizard
         private void SaveSettings()
         {
             IniFile _Ini = new IniFile(Settings.Files.GameExIni);
-            _Ini.WriteValue("General", "Theme", themeComboBox.Text);
+            // An empty box (no THEMES folder, or the stored theme not found there) keeps the saved theme.
+            if (themeComboBox.Text != "")
+                _Ini.WriteValue("General", "Theme", themeComboBox.Text);
         }
 
         private void DisposeImage()

@@ -28,10 +28,10 @@ namespace SetupWizard{public class WordWrap{
                     // iMaxLength.
                     if (sPart.LastIndexOf(" ") == -1 && sPart.LastIndexOf("\r") == -1)    //If there is no space or \r, then set New Line +2 after iMaxLength
                     { 
-                        sPart = sText.Substring(0,iMaxLength) + _newLine;
-                        // The two characters after the window are appended here, after the
-                        // inserted line break.
-                        sNewText += sPart + sText.Substring(iMaxLength,2); 
+                        sPart = sText.Substring(0, Math.Min(iMaxLength + 2, sText.Length));
+                        // The (at most) two characters after the window follow the inserted line
+                        // break.
+                        sNewText += sPart.Insert(iMaxLength, _newLine); 
                     }
                     else
                     {

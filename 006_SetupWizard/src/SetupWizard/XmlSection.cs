@@ -655,6 +655,7 @@ namespace SetupWizard
         /// </summary>
         private void AdvancedConfigEditor_Exited(object sender, EventArgs e)
         {
+            ((Process)sender).Dispose();
             UpdateEmuConfigComboBoxDelegate d = new UpdateEmuConfigComboBoxDelegate(UpdateEmuConfigComboBox);
             Global.MainForm.BeginInvoke(d);
         }
@@ -991,11 +992,10 @@ namespace SetupWizard
                                     setting.Default = option.Name;
                                 }
                             }
-                            // Here only the selection is cleared; Default keeps the previous
-                            // value.
                             if (setting.IniDefault == "")
                             {
                                 comboBox.SelectedIndex = -1;
+                                setting.Default = "";
                             }
                             break;
                     }

@@ -66,6 +66,15 @@ namespace SetupWizard
 				{
 					components.Dispose();
 				}
+				timerPollJoystick.Dispose();
+				foreach (Device device in joyDevice)
+				{
+					if (device != null)
+					{
+						device.Unacquire();
+						device.Dispose();
+					}
+				}
 			}
 			base.Dispose( disposing );
 		}
@@ -159,6 +168,7 @@ namespace SetupWizard
 			}
 			catch(Exception ex)
 			{
+				StopTimer();
 				MessageBox.Show(ex.Message);
 			}
 		}

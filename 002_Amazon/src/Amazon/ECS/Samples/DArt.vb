@@ -61,12 +61,14 @@ Public Class DArt
             ImageURL = GetImageURL(ECSClient, ISR)
             If ImageURL = "" And Not Artist = "" And Not Title = "" Then
                 ISR.Title = ""
+                ImageURL = GetImageURL(ECSClient, ISR)
             End If
 
             ' An empty URL means no image was found or the search failed, so no file is written.
             If Not ImageURL = "" Then
-                Dim WC As New System.Net.WebClient
-                WC.DownloadFile(ImageURL, FilePath)
+                Using WC As New System.Net.WebClient
+                    WC.DownloadFile(ImageURL, FilePath)
+                End Using
             End If
 
         Catch
