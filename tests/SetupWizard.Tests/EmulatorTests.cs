@@ -45,8 +45,11 @@ public class EmulatorTests : IDisposable
         File.WriteAllText(Path.Combine(Settings.Folders.EmulatorConfig, name + ".ini"), "[Emulator]\n" + keys);
     }
 
-    /// <summary>Zips what fill puts in a folder and serves it at /name; any other file is not found.</summary>
-    void Serve(string name, string subFolder, Action<string> fill, bool sendLength = true)
+    /// <summary>
+    /// Zips what fill puts in a folder and serves it at /name; any other file is not found. With hold, the
+    /// download (the request after the size request) comes without a length and ends hold ms after its last byte.
+    /// </summary>
+    void Serve(string name, string subFolder, Action<string> fill, bool sendLength = true, int hold = 0)
     {
         string folder = Path.Combine(App, "zip");
         if (Directory.Exists(folder))
@@ -60,6 +63,7 @@ public class EmulatorTests : IDisposable
         server = new HttpListener();
         server.Prefixes.Add("http://" + Host + "/");
         server.Start();
+        int served = 0;
         new Thread(() =>
         {
             while (server.IsListening)
@@ -71,9 +75,12 @@ public class EmulatorTests : IDisposable
                         c.Response.StatusCode = 404;
                     else
                     {
-                        if (sendLength)
+                        bool held = hold > 0 && served++ > 0;
+                        if (sendLength && !held)
                             c.Response.ContentLength64 = data.Length;
                         c.Response.OutputStream.Write(data, 0, data.Length);
+                        c.Response.OutputStream.Flush();
+                        Thread.Sleep(held ? hold : 0);
                     }
                     c.Response.Close();
                 }
@@ -181,7 +188,8 @@ public class EmulatorTests : IDisposable
         form = Start("[Emulator_1]\nStartPageName=Bravo\n");
         Profile("Alpha", "StartPageName=Alpha\nSystem=Zeta\nDownloadURL=http://" + Host + "/alpha.zip\n");
         Profile("Bravo", "StartPageName=Bravo\n");
-        Serve("alpha.zip", "Alpha", f => File.WriteAllText(Path.Combine(f, "alpha.exe"), "emulator"));
+        // Every byte is in a second before the download ends: the file is unpacked only once it is closed.
+        Serve("alpha.zip", "Alpha", f => File.WriteAllText(Path.Combine(f, "alpha.exe"), "emulator"), true, 1000);
         string folder = Path.Combine(App, "EMULATORS");
         GoTo(form, "Advanced", "Emulator Download");
         ListView list = Find<ListView>("EmulatorList");

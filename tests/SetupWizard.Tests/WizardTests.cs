@@ -163,6 +163,8 @@ public class WizardTests : IDisposable
         // A word as long as the line, or one longer, is broken there.
         Assert.Equal("abcde" + Environment.NewLine, WordWrap.Wrap("abcde", 5));
         Assert.Equal("abcde" + Environment.NewLine + "f", WordWrap.Wrap("abcdef", 5));
+        // A line break with no space before it leaves the text after it to be wrapped.
+        Assert.Equal("ab\r\ncdef" + Environment.NewLine + "gh", WordWrap.Wrap("ab\r\ncdefgh", 5));
     }
     [Fact]
     public void MameFolder_FillsNewestMameExeAndOnlyExistingSubFolders()

@@ -38,8 +38,9 @@ namespace SetupWizard
         private void UpdateProgress(Int64 BytesRead, Int64 TotalBytes)
         {
             // The size can be unknown (-1) or 0, and in that case the percentage stays where it
-            // was. Example: 1024 of 4096 bytes gives 25.
-            if (TotalBytes > 0)
+            // was. Example: 1024 of 4096 bytes gives 25. The last block does not count: 100 is set
+            // only once the file is closed.
+            if (TotalBytes > 0 && BytesRead < TotalBytes)
             {
                 PercentProgress = Convert.ToInt32((BytesRead * 100) / TotalBytes);
             }
@@ -99,6 +100,10 @@ namespace SetupWizard
                         strLocal?.Close();
                         strLocal = null;
                     }
+                    // The whole file is in and closed, also when the server sent no size to count up
+                    // to 100; this is set before the thread is let go, so it never reads as stopped first.
+                    if (MessageError == null)
+                        PercentProgress = 100;
                     if (thrDownload != null)
                     {
                         thrDownload = null;
@@ -106,9 +111,6 @@ namespace SetupWizard
                 }
             }
             StopDownload();
-            // The whole file is in and closed, also when the server sent no size to count up to 100.
-            if (MessageError == null)
-                PercentProgress = 100;
         }
 
         /// <summary>

@@ -35,7 +35,7 @@ namespace SetupWizard{public class WordWrap{
                     }
                     else
                     {
-                        if (!sPart.EndsWith(" "))
+                        if (!sPart.EndsWith(" ") && sPart.LastIndexOf(" ") != -1)
                             sPart = sPart.Substring(0, 1 + sPart.LastIndexOf(" ")); //If Last Character isn't " " and there is already a Space -> Cut the String and insert New Line
                         if (sPart.LastIndexOf("\r") != -1) // check for newline
                         {
