@@ -101,7 +101,7 @@ namespace SetupWizard
                         strLocal = null;
                     }
                     // The whole file is in and closed, also when the server sent no size to count up
-                    // to 100; this is set before the thread is let go, so it never reads as stopped first.
+                    // to 100; it is set before the thread is let go, so it is done before it reads as stopped.
                     if (MessageError == null)
                         PercentProgress = 100;
                     if (thrDownload != null)
