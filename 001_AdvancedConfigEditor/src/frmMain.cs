@@ -124,7 +124,7 @@ namespace AdvancedConfigEditor
                         {
                             // A zero KeyCode clears the cell; cancelling the dialog leaves the old
                             // text.
-                            var xKey = ((int)frmInput.KeyCode == 0) ? string.Empty : frmInput.KeyCode.ToString();
+                            var xKey = (frmInput.KeyCode == Keys.None) ? string.Empty : frmInput.KeyCode.ToString();
                             
                             lvwJoyMapping.SetCellText(row, col, xKey);
                         }
@@ -144,7 +144,7 @@ namespace AdvancedConfigEditor
                     {
                         if (frm.ShowDialog(this) == DialogResult.OK)
                         {
-                            var xKey = ((int)frmInput.KeyCode == 0) ? string.Empty : frmInput.KeyCode.ToString();
+                            var xKey = (frmInput.KeyCode == Keys.None) ? string.Empty : frmInput.KeyCode.ToString();
 
                             lvwBlockKeys.SetCellText(row, col, xKey);
                         }
@@ -165,7 +165,7 @@ namespace AdvancedConfigEditor
                     {
                         if (frm.ShowDialog(this) == DialogResult.OK)
                         {
-                            var xKey = ((int)frmInput.KeyCode == 0) ? string.Empty : frmInput.KeyCode.ToString();
+                            var xKey = (frmInput.KeyCode == Keys.None) ? string.Empty : frmInput.KeyCode.ToString();
 
                             lvwKeyboardReMap.SetCellText(row, col, xKey);
                         }
@@ -176,7 +176,7 @@ namespace AdvancedConfigEditor
                     {
                         if (frm.ShowDialog(this) == DialogResult.OK)
                         {
-                            var xKey = ((int)frmInput.KeyCode == 0) ? string.Empty : frmInput.KeyCode.ToString();
+                            var xKey = (frmInput.KeyCode == Keys.None) ? string.Empty : frmInput.KeyCode.ToString();
 
                             lvwKeyboardReMap.SetCellText(row, col, xKey);
                         }
