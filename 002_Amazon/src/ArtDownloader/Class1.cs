@@ -27,10 +27,10 @@ namespace ArtDownloader
 		/// Tries the album-artist keyword, then the album, then the artist; the first download that
 		/// does not throw counts one success, and only when all three throw is one failure counted.
 		/// </summary>
-		public void DownloadArt(string d, string filename, string Album, string AlbumArtist, string Artist)
+		public void DownloadArt(string folder, string filename, string Album, string AlbumArtist, string Artist)
 		{
 			ImageSearch searcher = new ImageSearch(Album, AlbumArtist, Artist, "albumartist");
-			ImageDownloader downloader = new ImageDownloader(d, searcher, filename);
+			ImageDownloader downloader = new ImageDownloader(folder, searcher, filename);
 
 			try
 			{
@@ -43,7 +43,7 @@ namespace ArtDownloader
 			{
 				//now try the album name
 				ImageSearch searcher1 = new ImageSearch(Album, AlbumArtist, Artist, "album");
-				ImageDownloader downloader1 = new ImageDownloader(d, searcher1, filename);
+				ImageDownloader downloader1 = new ImageDownloader(folder, searcher1, filename);
 				
 				try
 				{
@@ -54,7 +54,7 @@ namespace ArtDownloader
 				{
 					//now try just the artist
 					ImageSearch searcher2 = new ImageSearch(Album, AlbumArtist, Artist, "artist");
-					ImageDownloader downloader2 = new ImageDownloader(d, searcher2, filename);
+					ImageDownloader downloader2 = new ImageDownloader(folder, searcher2, filename);
 					
 					try
 					{
@@ -74,12 +74,12 @@ namespace ArtDownloader
 		/// DVDs get a single search with no fallback, and a failure is swallowed without touching
 		/// the fail count.
 		/// </summary>
-		public void DownloadDVDArt(string d, string filename, string Album, string AlbumArtist, string Artist)
+		public void DownloadDVDArt(string folder, string filename, string Album, string AlbumArtist, string Artist)
 		{
 			try
 			{
 				ImageSearch searcher = new ImageSearch(Album, AlbumArtist, Artist, "dvd");
-				ImageDownloader downloader = new ImageDownloader(d, searcher, filename);
+				ImageDownloader downloader = new ImageDownloader(folder, searcher, filename);
 
 				downloader.DownloadImage(m_SuccessCount.ToString());
 				m_SuccessCount++;
