@@ -81,8 +81,7 @@ namespace ArtDownloader
 			if(IsCorrupt)
 			{
 				File.Delete(SavePath + FileName);
-				Exception corruptFile = new Exception("Amazon does not have a valid image file.");
-				throw corruptFile;
+				throw new Exception("Amazon does not have a valid image file.");
 			}
 		}
 	}
