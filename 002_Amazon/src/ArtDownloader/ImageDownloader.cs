@@ -67,7 +67,7 @@ namespace ArtDownloader
 		/// Falls back from large to medium to small, each overwriting the same file; if all are too
 		/// small the file is deleted so no broken image is left, then the method throws.
 		/// </summary>
-		public void DownloadImage(string si)
+		public void DownloadImage(string successCount)
 		{
 			Downloader.DownloadFile(SearchResults.LargeImage, SavePath + FileName);
 			if(IsCorrupt)
