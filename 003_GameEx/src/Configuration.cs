@@ -396,7 +396,7 @@ namespace GameEx
 		{
 			string[] keyboard_array = null;
 			string[] joypad_array = null;
-			string input, curitem;
+			string input, joypadCombo;
 			int i;
 
 			IniFile MyIni = new IniFile(Path.Combine(Path.GetDirectoryName(this.GetType().Assembly.Location),"PluginExit.ini"));
@@ -432,9 +432,9 @@ namespace GameEx
 			}
 
 			input = MyIni.ReadValue("Keyboard", "Combo");
-			curitem = MyIni.ReadValue("JoyPad", "Combo");
+			joypadCombo = MyIni.ReadValue("JoyPad", "Combo");
 			keyboard_array = input.Split(',');
-			joypad_array = curitem.Split(',');
+			joypad_array = joypadCombo.Split(',');
 			if (keyboard_array.Length > 0)
 			{
 				for (i = 0; i < keyboard_array.Length; i++)
