@@ -564,20 +564,20 @@ namespace GameEx
 		/// </summary>
 		private void ReadNewInput(int input, ref int[] array)
 		{
-			int[] newarray;
+			int[] oldarray;
 			int i;
 
-			newarray = array;
-			if (newarray == null)
+			oldarray = array;
+			if (oldarray == null)
 			{
 				array = new int[1];
 			}
 			else
 			{
-				array = new int[newarray.Length + 1];
+				array = new int[oldarray.Length + 1];
 
-				for (i = 0; i < newarray.Length; i++)
-					array[i] = newarray[i];
+				for (i = 0; i < oldarray.Length; i++)
+					array[i] = oldarray[i];
 			}
 
 			array[array.Length-1] = input;
