@@ -604,38 +604,38 @@ namespace GameEx
 		{
 			// Slots 0 to 11 hold buttons 1 to 12, which are list items 4 to 15. Slots 32 to 35
 			// hold Up, Right, Down and Left, which are items 0 to 3.
-			bool[] keycode = new bool[36];
+			bool[] buttons = new bool[36];
 			if (clbJoyPad.CheckedItems.Count > 0)
 			{
 				if (clbJoyPad.GetItemChecked(0))
-					keycode[32] = true;
+					buttons[32] = true;
 				else
-					keycode[32] = false;
+					buttons[32] = false;
 
 				if (clbJoyPad.GetItemChecked(1))
-					keycode[33] = true;
+					buttons[33] = true;
 				else
-					keycode[33] = false;
+					buttons[33] = false;
 
 				if (clbJoyPad.GetItemChecked(2))
-					keycode[34] = true;
+					buttons[34] = true;
 				else
-					keycode[34] = false;
+					buttons[34] = false;
 
 				if (clbJoyPad.GetItemChecked(3))
-					keycode[35] = true;
+					buttons[35] = true;
 				else
-					keycode[35] = false;
+					buttons[35] = false;
 
 				for (int i = 4; i < clbJoyPad.Items.Count; i++)
 				{
 					if (clbJoyPad.GetItemChecked(i))
-						keycode[i-4] = true;
+						buttons[i-4] = true;
 					else
-						keycode[i-4] = false;
+						buttons[i-4] = false;
 				}
 
-				if (dinput.CheckJoyPadCombo(keycode))
+				if (dinput.CheckJoyPadCombo(buttons))
 					MessageBox.Show("JoyPad Combo!");
 			}
 		}
