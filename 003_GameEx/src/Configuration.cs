@@ -647,21 +647,21 @@ namespace GameEx
 			CheckKeyboardCombo();
 			CheckJoyPadCombo();
 
-			int key = dinput.GetJoyPadButton();
+			int button = dinput.GetJoyPadButton();
 			// -1 means no joypad button is pressed.
-			if (key == -1)
+			if (button == -1)
 				// Nothing pressed so let's leave
 				return;
 
 			// Something was pressed
 			if (Record)
 			{
-				ReadNewInput(key, ref Joy_Password);
-				txtJoyPad.Text += key.ToString("x2") + " ";
+				ReadNewInput(button, ref Joy_Password);
+				txtJoyPad.Text += button.ToString("x2") + " ";
 			}
 			else
 			{
-				Check_Password(key, ref Joy_Password, ref Joy_Password_Pos);
+				Check_Password(button, ref Joy_Password, ref Joy_Password_Pos);
 			}
 			// Turning the timer off and on restarts its 200 ms interval, so the next poll comes a
 			// full interval after a handled press.
