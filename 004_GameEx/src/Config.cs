@@ -2,6 +2,7 @@ using System;
 using System.ComponentModel;
 using System.Drawing;
 using System.Diagnostics;
+using System.IO.Ports;
 using System.Windows.Forms;
 
 namespace GameEx
@@ -839,7 +840,7 @@ namespace GameEx
 						cboPortNum.Text = "COM" + Global.BetaBrite.PortNum.ToString();
 						cboBaudRate.Text = Global.BetaBrite.BaudRate.ToString();
 						cboDataBits.Text = Global.BetaBrite.DataBits.ToString();
-						// The cast relies on ParityNames being in the same order as the ParityType
+						// The cast relies on ParityNames being in the same order as the Parity
 						// values.
 						cboParity.SelectedIndex = (int)Global.BetaBrite.Parity;
 						cboStopBits.SelectedIndex = (int)Global.BetaBrite.StopBits - 1;
@@ -1074,22 +1075,22 @@ namespace GameEx
 				switch (cboLCDDevice.Text)
 				{
 					case "BetaBrite": 
-						Global.BetaBrite.Parity = (SerialPort.ParityType)cboParity.SelectedIndex;
+						Global.BetaBrite.Parity = (Parity)cboParity.SelectedIndex;
 						break;
 					case "BPP-440": 
-						Global.BPP440.Parity = (SerialPort.ParityType)cboParity.SelectedIndex;
+						Global.BPP440.Parity = (Parity)cboParity.SelectedIndex;
 						break;
 					case "CrystalFontz 631": 
-						Global.CrystalFontz631.Parity = (SerialPort.ParityType)cboParity.SelectedIndex;
+						Global.CrystalFontz631.Parity = (Parity)cboParity.SelectedIndex;
 						break;
 					case "CrystalFontz 632/4": 
-						Global.CrystalFontz632.Parity = (SerialPort.ParityType)cboParity.SelectedIndex;
+						Global.CrystalFontz632.Parity = (Parity)cboParity.SelectedIndex;
 						break;
 					case "PJRC": 
-						Global.PJRC.Parity = (SerialPort.ParityType)cboParity.SelectedIndex;
+						Global.PJRC.Parity = (Parity)cboParity.SelectedIndex;
 						break;
 					case "ProLite": 
-						Global.ProLite.Parity = (SerialPort.ParityType)cboParity.SelectedIndex;
+						Global.ProLite.Parity = (Parity)cboParity.SelectedIndex;
 						break;
 				}
 			}
@@ -1108,22 +1109,22 @@ namespace GameEx
 					case "BetaBrite": 
 						// The enum is offset by one from the list: index 0 ("1") becomes value 1,
 						// and index 2 ("1.5") becomes value 3.
-						Global.BetaBrite.StopBits = (SerialPort.StopBitsType)(cboStopBits.SelectedIndex + 1);
+						Global.BetaBrite.StopBits = (StopBits)(cboStopBits.SelectedIndex + 1);
 						break;
 					case "BPP-440": 
-						Global.BPP440.StopBits = (SerialPort.StopBitsType)(cboStopBits.SelectedIndex + 1);
+						Global.BPP440.StopBits = (StopBits)(cboStopBits.SelectedIndex + 1);
 						break;
 					case "CrystalFontz 631": 
-						Global.CrystalFontz631.StopBits = (SerialPort.StopBitsType)(cboStopBits.SelectedIndex + 1);
+						Global.CrystalFontz631.StopBits = (StopBits)(cboStopBits.SelectedIndex + 1);
 						break;
 					case "CrystalFontz 632/4": 
-						Global.CrystalFontz632.StopBits = (SerialPort.StopBitsType)(cboStopBits.SelectedIndex + 1);
+						Global.CrystalFontz632.StopBits = (StopBits)(cboStopBits.SelectedIndex + 1);
 						break;
 					case "PJRC": 
-						Global.PJRC.StopBits = (SerialPort.StopBitsType)(cboStopBits.SelectedIndex + 1);
+						Global.PJRC.StopBits = (StopBits)(cboStopBits.SelectedIndex + 1);
 						break;
 					case "ProLite": 
-						Global.ProLite.StopBits = (SerialPort.StopBitsType)(cboStopBits.SelectedIndex + 1);
+						Global.ProLite.StopBits = (StopBits)(cboStopBits.SelectedIndex + 1);
 						break;
 				}
 			}

@@ -1,4 +1,5 @@
 using System;
+using System.IO.Ports;
 
 namespace GameEx
 {
@@ -103,8 +104,8 @@ namespace GameEx
 				d.PortNum = ReadInt(ini, LCDSections[i], "PortNum", d.PortNum, 1, 8);
 				d.BaudRate = ReadInt(ini, LCDSections[i], "BaudRate", d.BaudRate, 9600, 115200);
 				d.DataBits = ReadInt(ini, LCDSections[i], "DataBits", d.DataBits, 5, 8);
-				d.Parity = (SerialPort.ParityType)ReadInt(ini, LCDSections[i], "Parity", (int)d.Parity, 0, 4);
-				d.StopBits = (SerialPort.StopBitsType)ReadInt(ini, LCDSections[i], "StopBits", (int)d.StopBits, 1, 3);
+				d.Parity = (Parity)ReadInt(ini, LCDSections[i], "Parity", (int)d.Parity, 0, 4);
+				d.StopBits = (StopBits)ReadInt(ini, LCDSections[i], "StopBits", (int)d.StopBits, 1, 3);
 				d.LCDSize = (LCDDevice.LCDSizeType)ReadInt(ini, LCDSections[i], "LCDSize", (int)d.LCDSize, 0, 2);
 			}
 			Global.PJRC.LCDFont = ReadInt(ini, "PJRC", "LCDFont", Global.PJRC.LCDFont, 0, 3);

@@ -4,6 +4,7 @@
 // it is told on the console, control codes as <XX>.
 using System;
 using System.Collections.Generic;
+using System.IO.Ports;
 using System.Text.RegularExpressions;
 
 namespace GameEx
@@ -13,8 +14,8 @@ namespace GameEx
 		public int PortNum;
 		public int BaudRate;
 		public int DataBits;
-		public SerialPort.ParityType Parity;
-		public SerialPort.StopBitsType StopBits;
+		public Parity Parity;
+		public StopBits StopBits;
 		public bool IsOpen;
 		public readonly List<string> Written = new List<string>();
 
@@ -23,7 +24,7 @@ namespace GameEx
 			get { return Written.Count == 0 ? null : Written[Written.Count - 1]; }
 		}
 
-		public void Open(int portNum, int baudRate, int dataBits, SerialPort.ParityType parity, SerialPort.StopBitsType stopBits)
+		public void Open(int portNum, int baudRate, int dataBits, Parity parity, StopBits stopBits)
 		{
 			Close();
 			if (portNum < 1 || ComPort.InUse(portNum))

@@ -1,4 +1,5 @@
 using System;
+using System.IO.Ports;
 using System.Text;
 
 namespace GameEx
@@ -15,8 +16,8 @@ namespace GameEx
 		public int PortNum = 1;
 		public int BaudRate = 9600;
 		public int DataBits = 8;
-		public SerialPort.ParityType Parity = SerialPort.ParityType.None;
-		public SerialPort.StopBitsType StopBits = SerialPort.StopBitsType.One;
+		public Parity Parity = Parity.None;
+		public StopBits StopBits = StopBits.One;
 		public LCDSizeType LCDSize = LCDSizeType.Size40x4;
 		public bool Enabled = false;
 
