@@ -33,9 +33,9 @@ namespace GameEx
         /// Table order matters. GetKeyName returns the first entry whose code matches, and two
         /// names can share one code. KEYCODE_ENTER and KEYCODE_ENTER_PAD both use VK_RETURN, so a
         /// reverse lookup of VK_RETURN always gives KEYCODE_ENTER. Char entries go through
-        /// VkKeyScan and depend on the current keyboard layout. Plain int entries such as 189 pick
-        /// the int constructor and are stored unchanged. KEYCODE_PRTSCR is stored as 0, so
-        /// GetKeyName(0) returns it.
+        /// VkKeyScan and depend on the current keyboard layout. Int entries such as
+        /// (int)Keys.OemMinus pick the int constructor and are stored unchanged. KEYCODE_PRTSCR
+        /// is stored as 0, so GetKeyName(0) returns it.
         /// </summary>
         public MameManager.KeyCodeNode[] KeyCodeMap = new MameManager.KeyCodeNode[]
         {
@@ -44,28 +44,28 @@ namespace GameEx
             new MameManager.KeyCodeNode("KEYCODE_4", '4'),             new MameManager.KeyCodeNode("KEYCODE_5", '5'),
             new MameManager.KeyCodeNode("KEYCODE_6", '6'),             new MameManager.KeyCodeNode("KEYCODE_7", '7'),
             new MameManager.KeyCodeNode("KEYCODE_8", '8'),             new MameManager.KeyCodeNode("KEYCODE_9", '9'),
-            new MameManager.KeyCodeNode("KEYCODE_0", '0'),             new MameManager.KeyCodeNode("KEYCODE_MINUS", 189),
-            new MameManager.KeyCodeNode("KEYCODE_EQUALS", 187),             new MameManager.KeyCodeNode("KEYCODE_BACKSPACE", VirtualKeys.VK_BACK),
+            new MameManager.KeyCodeNode("KEYCODE_0", '0'),             new MameManager.KeyCodeNode("KEYCODE_MINUS", (int)Keys.OemMinus),
+            new MameManager.KeyCodeNode("KEYCODE_EQUALS", (int)Keys.Oemplus),             new MameManager.KeyCodeNode("KEYCODE_BACKSPACE", VirtualKeys.VK_BACK),
             new MameManager.KeyCodeNode("KEYCODE_TAB", VirtualKeys.VK_TAB),             new MameManager.KeyCodeNode("KEYCODE_Q", 'Q'),
             new MameManager.KeyCodeNode("KEYCODE_W", 'W'),             new MameManager.KeyCodeNode("KEYCODE_E", 'E'),
             new MameManager.KeyCodeNode("KEYCODE_R", 'R'),             new MameManager.KeyCodeNode("KEYCODE_T", 'T'),
             new MameManager.KeyCodeNode("KEYCODE_Y", 'Y'),             new MameManager.KeyCodeNode("KEYCODE_U", 'U'),
             new MameManager.KeyCodeNode("KEYCODE_I", 'I'),             new MameManager.KeyCodeNode("KEYCODE_O", 'O'),
-            new MameManager.KeyCodeNode("KEYCODE_P", 'P'),             new MameManager.KeyCodeNode("KEYCODE_OPENBRACE", 219),
-            new MameManager.KeyCodeNode("KEYCODE_CLOSEBRACE", 221),             new MameManager.KeyCodeNode("KEYCODE_ENTER", VirtualKeys.VK_RETURN),
+            new MameManager.KeyCodeNode("KEYCODE_P", 'P'),             new MameManager.KeyCodeNode("KEYCODE_OPENBRACE", (int)Keys.OemOpenBrackets),
+            new MameManager.KeyCodeNode("KEYCODE_CLOSEBRACE", (int)Keys.OemCloseBrackets),             new MameManager.KeyCodeNode("KEYCODE_ENTER", VirtualKeys.VK_RETURN),
             new MameManager.KeyCodeNode("KEYCODE_LCONTROL", VirtualKeys.VK_LCONTROL),             new MameManager.KeyCodeNode("KEYCODE_A", 'A'),
             new MameManager.KeyCodeNode("KEYCODE_S", 'S'),             new MameManager.KeyCodeNode("KEYCODE_D", 'D'),
             new MameManager.KeyCodeNode("KEYCODE_F", 'F'),             new MameManager.KeyCodeNode("KEYCODE_G", 'G'),
             new MameManager.KeyCodeNode("KEYCODE_H", 'H'),             new MameManager.KeyCodeNode("KEYCODE_J", 'J'),
             new MameManager.KeyCodeNode("KEYCODE_K", 'K'),             new MameManager.KeyCodeNode("KEYCODE_L", 'L'),
-            new MameManager.KeyCodeNode("KEYCODE_COLON", 186),             new MameManager.KeyCodeNode("KEYCODE_QUOTE", 222),
-            new MameManager.KeyCodeNode("KEYCODE_TILDE", 192),             new MameManager.KeyCodeNode("KEYCODE_LSHIFT", VirtualKeys.VK_LSHIFT),
-            new MameManager.KeyCodeNode("KEYCODE_BACKSLASH", 220),             new MameManager.KeyCodeNode("KEYCODE_Z", 'Z'),
+            new MameManager.KeyCodeNode("KEYCODE_COLON", (int)Keys.OemSemicolon),             new MameManager.KeyCodeNode("KEYCODE_QUOTE", (int)Keys.OemQuotes),
+            new MameManager.KeyCodeNode("KEYCODE_TILDE", (int)Keys.Oemtilde),             new MameManager.KeyCodeNode("KEYCODE_LSHIFT", VirtualKeys.VK_LSHIFT),
+            new MameManager.KeyCodeNode("KEYCODE_BACKSLASH", (int)Keys.OemPipe),             new MameManager.KeyCodeNode("KEYCODE_Z", 'Z'),
             new MameManager.KeyCodeNode("KEYCODE_X", 'X'),             new MameManager.KeyCodeNode("KEYCODE_C", 'C'),
             new MameManager.KeyCodeNode("KEYCODE_V", 'V'),             new MameManager.KeyCodeNode("KEYCODE_B", 'B'),
             new MameManager.KeyCodeNode("KEYCODE_N", 'N'),             new MameManager.KeyCodeNode("KEYCODE_M", 'M'),
-            new MameManager.KeyCodeNode("KEYCODE_COMMA", 188),             new MameManager.KeyCodeNode("KEYCODE_STOP", 190),
-            new MameManager.KeyCodeNode("KEYCODE_SLASH", 191),             new MameManager.KeyCodeNode("KEYCODE_RSHIFT", VirtualKeys.VK_RSHIFT),
+            new MameManager.KeyCodeNode("KEYCODE_COMMA", (int)Keys.Oemcomma),             new MameManager.KeyCodeNode("KEYCODE_STOP", (int)Keys.OemPeriod),
+            new MameManager.KeyCodeNode("KEYCODE_SLASH", (int)Keys.OemQuestion),             new MameManager.KeyCodeNode("KEYCODE_RSHIFT", VirtualKeys.VK_RSHIFT),
             new MameManager.KeyCodeNode("KEYCODE_ASTERISK", VirtualKeys.VK_MULTIPLY),             new MameManager.KeyCodeNode("KEYCODE_LALT", VirtualKeys.VK_LMENU),
             new MameManager.KeyCodeNode("KEYCODE_SPACE", VirtualKeys.VK_SPACE),             new MameManager.KeyCodeNode("KEYCODE_CAPSLOCK", VirtualKeys.VK_CAPITAL),
             new MameManager.KeyCodeNode("KEYCODE_F1", VirtualKeys.VK_F1),             new MameManager.KeyCodeNode("KEYCODE_F2", VirtualKeys.VK_F2),
