@@ -297,20 +297,20 @@ namespace PluginManager
                 {
                     // LoadFrom keeps the assembly loaded for the life of the process; it is not
                     // unloaded after the scan.
-                    Assembly a = Assembly.LoadFrom(files[i]);
+                    Assembly assembly = Assembly.LoadFrom(files[i]);
 
-                    Type type = a.GetType("GameEx.Plugin");
+                    Type type = assembly.GetType("GameEx.Plugin");
 
                     if (type != null)
                     {
-                        object obj = Activator.CreateInstance(type);
+                        object instance = Activator.CreateInstance(type);
 
                         itemArray.Add(new ListViewItem(
                                             new string[] {
-                                                    GetProperty(obj,"Name").ToString(),
-                                                    GetProperty(obj,"Version").ToString(),
-                                                    GetProperty(obj,"Author").ToString(),
-                                                    GetProperty(obj,"Description").ToString()},
+                                                    GetProperty(instance,"Name").ToString(),
+                                                    GetProperty(instance,"Version").ToString(),
+                                                    GetProperty(instance,"Author").ToString(),
+                                                    GetProperty(instance,"Description").ToString()},
                                                     -1)
                                      );
                         // The entry is added only once its row is made, so a plugin whose
@@ -394,10 +394,10 @@ namespace PluginManager
                 switch (plugin.Type)
                 {
                     case PluginType.Managed:
-                        Assembly a = Assembly.LoadFrom(plugin.FileName);
-                        Type type = a.GetType("GameEx.Plugin");
-                        object obj = Activator.CreateInstance(type);
-                        InvokeMethod(obj, "Configure", null);
+                        Assembly assembly = Assembly.LoadFrom(plugin.FileName);
+                        Type type = assembly.GetType("GameEx.Plugin");
+                        object instance = Activator.CreateInstance(type);
+                        InvokeMethod(instance, "Configure", null);
                         break;
                     case PluginType.Native:
                         using (NativePlugin NP = new NativePlugin(plugin.FileName))
