@@ -108,18 +108,18 @@ namespace PluginManager
                                     sProperty, BindingFlags.GetProperty, null, obj, null);
         }
 
-        private object InvokeMethod(object obj, string sProperty, object[] oParam)
+        private object InvokeMethod(object obj, string sMethod, object[] oParam)
         {
             return obj.GetType().InvokeMember(
-                                    sProperty, BindingFlags.InvokeMethod, null, obj, oParam);
+                                    sMethod, BindingFlags.InvokeMethod, null, obj, oParam);
 
         }
 
-        private object InvokeMethod(object obj, string sProperty, object oValue)
+        private object InvokeMethod(object obj, string sMethod, object oValue)
         {
             object[] oParam = { oValue };
             return obj.GetType().InvokeMember(
-                                    sProperty, BindingFlags.InvokeMethod, null, obj, oParam);
+                                    sMethod, BindingFlags.InvokeMethod, null, obj, oParam);
 
         }
 
