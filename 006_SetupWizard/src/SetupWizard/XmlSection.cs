@@ -77,13 +77,10 @@ namespace SetupWizard
             helpImage = (Image)rm.GetObject("help");
             lockImage = (Image)rm.GetObject("regonly");
 
-            // The two counters are passed in swapped roles: "tab" carries the running vertical
-            // position in pixels and "index" the tab order. Every Draw method declares its
-            // parameters as (ref tab, ref top) and receives (ref index, ref tab), so "index"
-            // becomes the tab index and "tab" becomes the top coordinate. The first row starts 16
-            // pixels below the given top.
-            int tab = top + 16;
-            int index = 0;
+            // "y" carries the running vertical position in pixels and "tab" the tab order. The
+            // first row starts 16 pixels below the given top.
+            int y = top + 16;
+            int tab = 0;
 
             // load ini defaults
             LoadIniValues();
@@ -96,22 +93,22 @@ namespace SetupWizard
                 switch (setting.Type.ToLower())
                 {
                     case "label":
-                        DrawLabel(setting, ref index, ref tab);
+                        DrawLabel(setting, ref tab, ref y);
                         break;
                     case "file":
-                        DrawFolder(new EventHandler(TextBox_TextChanged), new EventHandler(File_Click), setting, ref index, ref tab);
+                        DrawFolder(new EventHandler(TextBox_TextChanged), new EventHandler(File_Click), setting, ref tab, ref y);
                         break;
                     case "filepath":
-                        DrawFolder(new EventHandler(TextBox_TextChanged), new EventHandler(FilePath_Click), setting, ref index, ref tab);
+                        DrawFolder(new EventHandler(TextBox_TextChanged), new EventHandler(FilePath_Click), setting, ref tab, ref y);
                         break;
                     case "folder":
-                        DrawFolder(new EventHandler(TextBox_TextChanged), new EventHandler(Folder_Click), setting, ref index, ref tab);
+                        DrawFolder(new EventHandler(TextBox_TextChanged), new EventHandler(Folder_Click), setting, ref tab, ref y);
                         break;
                     case "multifolder":
-                        DrawFolder(new EventHandler(TextBox_TextChanged), new EventHandler(MultiFolder_Click), setting, ref index, ref tab);
+                        DrawFolder(new EventHandler(TextBox_TextChanged), new EventHandler(MultiFolder_Click), setting, ref tab, ref y);
                         break;
                     case "textbox":
-                        DrawTextBox(new EventHandler(TextBox_TextChanged), setting, ref index, ref tab);
+                        DrawTextBox(new EventHandler(TextBox_TextChanged), setting, ref tab, ref y);
                         break;
                     case "dikey":
                         {
@@ -128,7 +125,7 @@ namespace SetupWizard
                                 dikey = setting.Default;
                             }
 
-                            DrawKeyboard(new EventHandler(DIKey_Click), setting, dikey, ref index, ref tab);
+                            DrawKeyboard(new EventHandler(DIKey_Click), setting, dikey, ref tab, ref y);
                         }
                         break;
                     case "vkkey":
@@ -143,33 +140,33 @@ namespace SetupWizard
                                 vkkey = setting.Default;
                             }
 
-                            DrawKeyboard(new EventHandler(VKKey_Click), setting, vkkey, ref index, ref tab);
+                            DrawKeyboard(new EventHandler(VKKey_Click), setting, vkkey, ref tab, ref y);
                         }
                         break;
                     case "joybutton":
                         // The stored value is converted without an integer check. Convert.ToInt32
                         // gives 0 for null and throws FormatException for empty or non-numeric
                         // text.
-                        DrawKeyboard(new EventHandler(JoyButton_Click), setting, GetJoyString(System.Convert.ToInt32(setting.IniValue)), ref index, ref tab);
+                        DrawKeyboard(new EventHandler(JoyButton_Click), setting, GetJoyString(System.Convert.ToInt32(setting.IniValue)), ref tab, ref y);
                         break;
                     case "combobox":
-                        DrawComboBox(new EventHandler(ComboBox_SelectedIndexChanged), setting, GetOptionArray(setting.OptionArray), GetComboBoxSelect(setting), ref index, ref tab);
+                        DrawComboBox(new EventHandler(ComboBox_SelectedIndexChanged), setting, GetOptionArray(setting.OptionArray), GetComboBoxSelect(setting), ref tab, ref y);
                         break;
                     case "radiobutton":
-                        DrawRadioButton(new EventHandler(RadioButton_CheckedChanged), setting, ref index, ref tab);
+                        DrawRadioButton(new EventHandler(RadioButton_CheckedChanged), setting, ref tab, ref y);
                         break;
                     case "links":
-                        DrawLinks(new EventHandler(Link_Click), setting, ref index, ref tab);
+                        DrawLinks(new EventHandler(Link_Click), setting, ref tab, ref y);
                         break;
                     case "mamefolder":
-                        DrawFolder(new EventHandler(MameFolder_TextChanged), new EventHandler(Folder_Click), setting, ref index, ref tab);
+                        DrawFolder(new EventHandler(MameFolder_TextChanged), new EventHandler(Folder_Click), setting, ref tab, ref y);
                         break;
                     case "wizardmode":
-                        DrawRadioButton(new EventHandler(WizardMode_CheckedChanged), setting, ref index, ref tab);
+                        DrawRadioButton(new EventHandler(WizardMode_CheckedChanged), setting, ref tab, ref y);
                         break;
                     case "question":
                         SetJumpDefault(setting);
-                        DrawRadioButton(new EventHandler(Question_CheckedChanged), setting, ref index, ref tab);
+                        DrawRadioButton(new EventHandler(Question_CheckedChanged), setting, ref tab, ref y);
                         break;
                     case "themedownload":
                         {
@@ -182,7 +179,7 @@ namespace SetupWizard
                         ThemeSelect = new ThemeSelector();
                         break;
                     case "karaokecheck":
-                        checkKaraoke = new CheckKaraoke(setting, tab);
+                        checkKaraoke = new CheckKaraoke(setting, y);
                         break;
                     case "emulatordownload":
                         {
@@ -200,37 +197,37 @@ namespace SetupWizard
                         EmuSelection = new EmulatorSelection();
                         break;
                     case "emulatorsetup":
-                        DrawComboBox(new EventHandler(EmulatorSetup_SelectedIndexChanged), setting, GetEmulators(), -1, ref index, ref tab);
+                        DrawComboBox(new EventHandler(EmulatorSetup_SelectedIndexChanged), setting, GetEmulators(), -1, ref tab, ref y);
                         break;
                     case "showemulator":
                         ((ComboBox)GetControlByType("EmulatorSetup")).SelectedIndex = Global.EmulatorIndex;
                         break;
                     case "daphnesetup":
-                        DrawComboBox(new EventHandler(DaphneSetup_SelectedIndexChanged), setting, GetDaphneGames(), -1, ref index, ref tab);
+                        DrawComboBox(new EventHandler(DaphneSetup_SelectedIndexChanged), setting, GetDaphneGames(), -1, ref tab, ref y);
                         break;
                     case "showdaphne":
                         ((ComboBox)GetControlByType("DaphneSetup")).SelectedIndex = Global.DaphneIndex;
                         break;
                     case "htmlappssetup":
-                        DrawComboBox(new EventHandler(HTMLAppsSetup_SelectedIndexChanged), setting, GetHTMLApps(), -1, ref index, ref tab);
+                        DrawComboBox(new EventHandler(HTMLAppsSetup_SelectedIndexChanged), setting, GetHTMLApps(), -1, ref tab, ref y);
                         break;
                     case "showhtmlapps":
                         ((ComboBox)GetControlByType("HTMLAppsSetup")).SelectedIndex = Global.HTMLAppsIndex;
                         break;
                     case "externalappssetup":
-                        DrawComboBox(new EventHandler(ExternalAppsSetup_SelectedIndexChanged), setting, GetExternalApps(), -1, ref index, ref tab);
+                        DrawComboBox(new EventHandler(ExternalAppsSetup_SelectedIndexChanged), setting, GetExternalApps(), -1, ref tab, ref y);
                         break;
                     case "showexternalapps":
                         ((ComboBox)GetControlByType("ExternalAppsSetup")).SelectedIndex = Global.ExternalAppsIndex;
                         break;
                     case "radiostationssetup":
-                        DrawComboBox(new EventHandler(RadioStationsSetup_SelectedIndexChanged), setting, GetRadioStations(), -1, ref index, ref tab);
+                        DrawComboBox(new EventHandler(RadioStationsSetup_SelectedIndexChanged), setting, GetRadioStations(), -1, ref tab, ref y);
                         break;
                     case "showradiostations":
                         ((ComboBox)GetControlByType("RadioStationsSetup")).SelectedIndex = Global.RadioStationsIndex;
                         break;
                     case "newsfeedssetup":
-                        DrawComboBox(new EventHandler(NewsFeedsSetup_SelectedIndexChanged), setting, GetNewsFeeds(), -1, ref index, ref tab);
+                        DrawComboBox(new EventHandler(NewsFeedsSetup_SelectedIndexChanged), setting, GetNewsFeeds(), -1, ref tab, ref y);
                         break;
                     case "shownewsfeeds":
                         ((ComboBox)GetControlByType("NewsFeedsSetup")).SelectedIndex = Global.NewsFeedsIndex;
@@ -239,7 +236,7 @@ namespace SetupWizard
                         // The DVD codec is stored as an index into the decoder list, not as a
                         // name, so the saved value depends on the order in which decoders are
                         // enumerated.
-                        DrawComboBox(new EventHandler(DVDCodec_SelectedIndexChanged), setting, GetDVDCodecs(), GetComboBoxIndex(setting.IniSection, setting.IniName), ref index, ref tab);
+                        DrawComboBox(new EventHandler(DVDCodec_SelectedIndexChanged), setting, GetDVDCodecs(), GetComboBoxIndex(setting.IniSection, setting.IniName), ref tab, ref y);
                         break;
                     case "joy":
                         string value = GetComboBoxValue(setting.IniSection, setting.IniName);
@@ -250,31 +247,31 @@ namespace SetupWizard
                             // empty value.
                             value = "-all attached devices-";
                         }
-                        DrawComboBox(new EventHandler(Joy_SelectedIndexChanged), setting, GetJoysticks(), value, ref index, ref tab);
+                        DrawComboBox(new EventHandler(Joy_SelectedIndexChanged), setting, GetJoysticks(), value, ref tab, ref y);
                         break;
                     case "database":
-                        DrawComboBox(new EventHandler(EmuConfig_SelectedIndexChanged), setting, GetDatabases(), GetComboBoxValue(setting.IniSection, setting.IniName), ref index, ref tab);
+                        DrawComboBox(new EventHandler(EmuConfig_SelectedIndexChanged), setting, GetDatabases(), GetComboBoxValue(setting.IniSection, setting.IniName), ref tab, ref y);
                         break;
                     case "customback":
-                        DrawComboBox(new EventHandler(EmuConfig_SelectedIndexChanged), setting, GetCustomBack(), GetComboBoxValue(setting.IniSection, setting.IniName), ref index, ref tab);
+                        DrawComboBox(new EventHandler(EmuConfig_SelectedIndexChanged), setting, GetCustomBack(), GetComboBoxValue(setting.IniSection, setting.IniName), ref tab, ref y);
                         break;
                     case "logos":
-                        DrawComboBox(new EventHandler(EmuConfig_SelectedIndexChanged), setting, GetLogos(), GetComboBoxValue(setting.IniSection, setting.IniName), ref index, ref tab);
+                        DrawComboBox(new EventHandler(EmuConfig_SelectedIndexChanged), setting, GetLogos(), GetComboBoxValue(setting.IniSection, setting.IniName), ref tab, ref y);
                         break;
                     case "ip":
-                        DrawComboBox(new EventHandler(IPAddress_SelectedIndexChanged), setting, GetIPAddress(), GetComboBoxValue(setting.IniSection, setting.IniName), ref index, ref tab);
+                        DrawComboBox(new EventHandler(IPAddress_SelectedIndexChanged), setting, GetIPAddress(), GetComboBoxValue(setting.IniSection, setting.IniName), ref tab, ref y);
                         break;
                     case "emuconfig":
-                        DrawComboBoxButton(new EventHandler(EmuConfig_SelectedIndexChanged), new EventHandler(EditConfig_Click), setting, GetEmuConfig(), GetComboBoxValue(setting.IniSection, setting.IniName), ref index, ref tab);
+                        DrawComboBoxButton(new EventHandler(EmuConfig_SelectedIndexChanged), new EventHandler(EditConfig_Click), setting, GetEmuConfig(), GetComboBoxValue(setting.IniSection, setting.IniName), ref tab, ref y);
                         break;
                     case "font":
-                        DrawComboBox(new EventHandler(EmuConfig_SelectedIndexChanged), setting, GetFonts(), GetComboBoxValue(setting.IniSection, setting.IniName), ref index, ref tab);
+                        DrawComboBox(new EventHandler(EmuConfig_SelectedIndexChanged), setting, GetFonts(), GetComboBoxValue(setting.IniSection, setting.IniName), ref tab, ref y);
                         break;
                     case "255":
-                        DrawComboBox(new EventHandler(EmuConfig_SelectedIndexChanged), setting, Get255(), GetComboBoxValue(setting.IniSection, setting.IniName), ref index, ref tab);
+                        DrawComboBox(new EventHandler(EmuConfig_SelectedIndexChanged), setting, Get255(), GetComboBoxValue(setting.IniSection, setting.IniName), ref tab, ref y);
                         break;
                     case "thankyou":
-                        thankYou = new Thankyou(setting, tab);
+                        thankYou = new Thankyou(setting, y);
                         break;
                     case "customselect":
                         customSelect = new CustomSelect(_parent);
