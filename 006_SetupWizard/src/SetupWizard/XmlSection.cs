@@ -322,8 +322,8 @@ namespace SetupWizard
         /// </summary>
         public void SaveIniDefaults()
         {
-            IniFile iniFile1 = new IniFile(Settings.Files.GameExIni);
-            IniFile iniFile2 = new IniFile(Settings.Files.CustomInputIni);
+            IniFile iniGameEx = new IniFile(Settings.Files.GameExIni);
+            IniFile iniCustomInput = new IniFile(Settings.Files.CustomInputIni);
             string optionValue = null;
 
             foreach (XmlSetting setting in SettingArray)
@@ -342,11 +342,11 @@ namespace SetupWizard
                 {
                     if (setting.IniSection.ToLower() == "keyboard" || setting.IniSection.ToLower() == "joystick")
                     {
-                        iniFile2.WriteValue(setting.IniSection, setting.IniName, optionValue);
+                        iniCustomInput.WriteValue(setting.IniSection, setting.IniName, optionValue);
                     }
                     else
                     {
-                        iniFile1.WriteValue(setting.IniSection, setting.IniName, optionValue);
+                        iniGameEx.WriteValue(setting.IniSection, setting.IniName, optionValue);
                     }
                 }
             }
@@ -358,8 +358,8 @@ namespace SetupWizard
         /// </summary>
         public void LoadIniValues()
         {
-            IniFile iniFile1 = new IniFile(Settings.Files.GameExIni);
-            IniFile iniFile2 = new IniFile(Settings.Files.CustomInputIni);
+            IniFile iniGameEx = new IniFile(Settings.Files.GameExIni);
+            IniFile iniCustomInput = new IniFile(Settings.Files.CustomInputIni);
 
             foreach (XmlSetting setting in SettingArray)
             {
@@ -367,11 +367,11 @@ namespace SetupWizard
                 {
                     if (setting.IniSection.ToLower() == "keyboard" || setting.IniSection.ToLower() == "joystick")
                     {
-                        setting.IniDefault = iniFile2.ReadValue(setting.IniSection, setting.IniName);
+                        setting.IniDefault = iniCustomInput.ReadValue(setting.IniSection, setting.IniName);
                     }
                     else
                     {
-                        setting.IniDefault = iniFile1.ReadValue(setting.IniSection, setting.IniName);
+                        setting.IniDefault = iniGameEx.ReadValue(setting.IniSection, setting.IniName);
                     }
                 }
                 else
@@ -387,8 +387,8 @@ namespace SetupWizard
         /// </summary>
         public void SaveIniValues()
         {
-            IniFile iniFile1 = new IniFile(Settings.Files.GameExIni);
-            IniFile iniFile2 = new IniFile(Settings.Files.CustomInputIni);
+            IniFile iniGameEx = new IniFile(Settings.Files.GameExIni);
+            IniFile iniCustomInput = new IniFile(Settings.Files.CustomInputIni);
 
             foreach (XmlSetting setting in SettingArray)
             {
@@ -398,14 +398,14 @@ namespace SetupWizard
                     {
                         if (setting.IniValueChanged())
                         {
-                            iniFile2.WriteValue(setting.IniSection, setting.IniName, setting.IniValue);
+                            iniCustomInput.WriteValue(setting.IniSection, setting.IniName, setting.IniValue);
                         }
                     }
                     else
                     {
                         if (setting.IniValueChanged())
                         {
-                            iniFile1.WriteValue(setting.IniSection, setting.IniName, setting.IniValue);
+                            iniGameEx.WriteValue(setting.IniSection, setting.IniName, setting.IniValue);
                         }
                     }
                 }
@@ -894,7 +894,7 @@ namespace SetupWizard
 
             if (KeyCode != -1)
             {
-                setting.IniValue = ((int)KeyCode).ToString();
+                setting.IniValue = KeyCode.ToString();
                 ((TextBox)GetControl(setting.Name, typeof(TextBox))).Text = KeyName;
             }
         }
