@@ -88,23 +88,22 @@ namespace SetupWizard
 
 			// The first column carries the checkbox and the 1-based slot number, so the "Name"
 			// column is the first sub item.
-			string[] textArray1 = new string[10];
-			textArray1[0] = "Enabled";
-			textArray1[1] = "Name";
-			textArray1[2] = "System";
-			textArray1[3] = "Category";
-			textArray1[4] = "Emulator";
-			textArray1[5] = "Version";
-			textArray1[6] = "Rating";
-			textArray1[7] = "Required Files";
-			textArray1[8] = "Website";
-			textArray1[9] = "Info";
-			string[] text = textArray1;
-			ColumnHeader[] headerArray = new ColumnHeader[text.Length];
+			string[] emulatorColumns = new string[10];
+			emulatorColumns[0] = "Enabled";
+			emulatorColumns[1] = "Name";
+			emulatorColumns[2] = "System";
+			emulatorColumns[3] = "Category";
+			emulatorColumns[4] = "Emulator";
+			emulatorColumns[5] = "Version";
+			emulatorColumns[6] = "Rating";
+			emulatorColumns[7] = "Required Files";
+			emulatorColumns[8] = "Website";
+			emulatorColumns[9] = "Info";
+			ColumnHeader[] headerArray = new ColumnHeader[emulatorColumns.Length];
 			for (int i = 0; i < headerArray.Length; i++)
 			{
 				headerArray[i] = new ColumnHeader();
-				headerArray[i].Text = text[i];
+				headerArray[i].Text = emulatorColumns[i];
 				// A width of -2 sizes each column to fit both its header and its content.
 				headerArray[i].Width = -2;
 			}
@@ -132,27 +131,26 @@ namespace SetupWizard
 
 			// This list has no "Enabled" column, so the profile name is the item text and becomes
 			// the file name of the profile.
-			string[] textArray2 = new string[9];
-			textArray2[0] = "Name";
-			textArray2[1] = "System";
-			textArray2[2] = "Category";
-			textArray2[3] = "Emulator";
-			textArray2[4] = "Version";
-			textArray2[5] = "Rating";
-			textArray2[6] = "Required Files";
-			textArray2[7] = "Website";
-			textArray2[8] = "Info";
-			string[] textArray3 = textArray2;
-			ColumnHeader[] headerArray2 = new ColumnHeader[textArray3.Length];
-			for (int j = 0; j < headerArray2.Length; j++)
+			string[] profileColumns = new string[9];
+			profileColumns[0] = "Name";
+			profileColumns[1] = "System";
+			profileColumns[2] = "Category";
+			profileColumns[3] = "Emulator";
+			profileColumns[4] = "Version";
+			profileColumns[5] = "Rating";
+			profileColumns[6] = "Required Files";
+			profileColumns[7] = "Website";
+			profileColumns[8] = "Info";
+			ColumnHeader[] profileHeaderArray = new ColumnHeader[profileColumns.Length];
+			for (int j = 0; j < profileHeaderArray.Length; j++)
 			{
-				headerArray2[j] = new ColumnHeader();
-				headerArray2[j].Text = textArray3[j];
-				headerArray2[j].Width = -2;
+				profileHeaderArray[j] = new ColumnHeader();
+				profileHeaderArray[j].Text = profileColumns[j];
+				profileHeaderArray[j].Width = -2;
 			}
 
 			this.lvwProfileEmulators.SuspendLayout();
-			this.lvwProfileEmulators.Columns.AddRange(headerArray2);
+			this.lvwProfileEmulators.Columns.AddRange(profileHeaderArray);
 			this.lvwProfileEmulators.Activation = ItemActivation.Standard;
 			this.lvwProfileEmulators.AutoArrange = false;
 			this.lvwProfileEmulators.CheckBoxes = false;
@@ -189,12 +187,12 @@ namespace SetupWizard
 		{
 			this.lvwEmulators.Items.Clear();
 
-			ListViewItem[] itemArray1 = new ListViewItem[255];
+			ListViewItem[] itemArray = new ListViewItem[255];
 			for (int i = 0; i < 255; i++)
 			{
-				itemArray1[i] = new ListViewItem(string.Empty, -1);
+				itemArray[i] = new ListViewItem(string.Empty, -1);
 			}
-			this.lvwEmulators.Items.AddRange(itemArray1);
+			this.lvwEmulators.Items.AddRange(itemArray);
 
 			for (int emuIndex = 0; emuIndex < 255; emuIndex++)
 			{
@@ -527,7 +525,7 @@ namespace SetupWizard
 			// key is non-empty. Slots with an empty key are not moved.
 			using (frmProcessing frmProcessing = new frmProcessing(255, 0, false))
 			{
-				frmProcessing.OnUpdateLoop += new frmProcessing.UpdateLoopDelegate(this.OnUpdateLoopSort1);
+				frmProcessing.OnUpdateLoop += new frmProcessing.UpdateLoopDelegate(this.OnUpdateLoopSortRead);
 				frmProcessing.ShowDialog(Global.MainForm);
 			}
 
@@ -536,7 +534,7 @@ namespace SetupWizard
 
 			using (frmProcessing frmProcessing = new frmProcessing(this.EmuSortArray.Count, 0, false))
 			{
-				frmProcessing.OnUpdateLoop += new frmProcessing.UpdateLoopDelegate(this.OnUpdateLoopSort2);
+				frmProcessing.OnUpdateLoop += new frmProcessing.UpdateLoopDelegate(this.OnUpdateLoopSortWrite);
 				frmProcessing.ShowDialog(Global.MainForm);
 			}
 			Global.MainForm.Cursor = Cursors.Default;
@@ -627,7 +625,7 @@ namespace SetupWizard
 			this.UpdateEmulator(Emulator);
 		}
 
-		private void OnUpdateLoopSort1(int loopValue, int loopCount)
+		private void OnUpdateLoopSortRead(int loopValue, int loopCount)
 		{
 			IniFile iniFile = new IniFile(Settings.Files.GameExIni);
 			string sourceSection = string.Format("Emulator_{0}", loopValue + 1);
@@ -658,7 +656,7 @@ namespace SetupWizard
 			}
 		}
 
-		private void OnUpdateLoopSort2(int loopValue, int loopCount)
+		private void OnUpdateLoopSortWrite(int loopValue, int loopCount)
 		{
 			IniFile iniFile = new IniFile(Settings.Files.GameExIni);
 
@@ -704,14 +702,14 @@ namespace SetupWizard
 		/// </summary>
 		private int GetIndexOfString(string[] s, string value)
 		{
-			int num = 0;
+			int index = 0;
 			foreach (string str in s)
 			{
 				if (str.Trim().ToLower() == value.Trim().ToLower())
 				{
-					return num;
+					return index;
 				}
-				num++;
+				index++;
 			}
 			return -1;
 		}
@@ -784,23 +782,22 @@ namespace SetupWizard
 			List<string> themeList = new List<string>();
 			string selectedName = null;
 
-			List<string> strArray = new List<string>();
-			DirectoryInfo info = new DirectoryInfo(Path.Combine( System.Windows.Forms.Application.StartupPath, "THEMES"));
+			DirectoryInfo themesFolder = new DirectoryInfo(Path.Combine( System.Windows.Forms.Application.StartupPath, "THEMES"));
 
 			// A missing THEMES folder throws. The catch then leaves the combo box with no items.
 			try
 			{
-				foreach (DirectoryInfo info2 in info.GetDirectories("*"))
+				foreach (DirectoryInfo themeFolder in themesFolder.GetDirectories("*"))
 				{
 					// The CONTROLPANEL folder is never offered as a theme, whatever its case.
-					if( info2.Name.ToUpper() != "CONTROLPANEL")
+					if( themeFolder.Name.ToUpper() != "CONTROLPANEL")
 					{
-						themeList.Add(info2.Name);
+						themeList.Add(themeFolder.Name);
 						// The comparison ignores case, but selectedName keeps the folder's own
 						// spelling so that it matches an entry in the list.
-						if (info2.Name.ToUpper() == themeName.ToUpper() )
+						if (themeFolder.Name.ToUpper() == themeName.ToUpper() )
 						{
-							selectedName = info2.Name;
+							selectedName = themeFolder.Name;
 						}
 					}
 				}
