@@ -225,8 +225,8 @@ namespace SetupWizard
 		// DVD Tab
 		private void CheckDVDPaths()
 		{
-			string sValue1;
-			string sValue2;
+			string sEnableDVD;
+			string sEnableDVDDisk;
 			string sPathList;
 
 			IniFile inifile = new IniFile(Settings.Files.GameExIni);
@@ -234,10 +234,10 @@ namespace SetupWizard
 			rtbVerify.SelectionColor = Color.Blue;
 			rtbVerify.AppendText("Verifying DVD..." + this._newLine);
 
-			sValue1 = inifile.ReadValue("DVD", "EnableDVD");
-			sValue2 = inifile.ReadValue("DVD", "EnableDVDDisk");
+			sEnableDVD = inifile.ReadValue("DVD", "EnableDVD");
+			sEnableDVDDisk = inifile.ReadValue("DVD", "EnableDVDDisk");
 			// The disk path is checked only when DVD support and DVD-from-disk are both enabled.
-			if (StringToBool(sValue1) == true && StringToBool(sValue2) == true)
+			if (StringToBool(sEnableDVD) == true && StringToBool(sEnableDVDDisk) == true)
 			{
 				sPathList = inifile.ReadValue("DVD", "DVDPath");
 				CheckMultiPathExists("DVD from Disk Path/s", sPathList);
@@ -680,7 +680,7 @@ namespace SetupWizard
 		/// </summary>
 		private void CheckMultiPathExists(string name, string path)
 		{
-			String[] temp;
+			String[] subpaths;
 
 			if (path == "" || path == null) return;
 
@@ -690,8 +690,8 @@ namespace SetupWizard
 				return;
 			}
 
-			temp = path.Split(';');
-			foreach (string subpath in temp)
+			subpaths = path.Split(';');
+			foreach (string subpath in subpaths)
 			{
 				CheckPathExists(name, subpath);
 			}
@@ -703,7 +703,7 @@ namespace SetupWizard
 		/// </summary>
 		private void CheckMultiFileCount(string name, string path, string wildcard)
 		{
-			String[] temp;
+			String[] subpaths;
 
 			if (path == "" || path == null) return;
 
@@ -713,8 +713,8 @@ namespace SetupWizard
 				return;
 			}
 
-			temp = path.Split(';');
-			foreach (string subpath in temp)
+			subpaths = path.Split(';');
+			foreach (string subpath in subpaths)
 			{
 				CheckFileCount(name, subpath, wildcard);
 			}
@@ -726,7 +726,7 @@ namespace SetupWizard
 		/// </summary>
 		private void CheckFileCountMultiWildcard(string name, string path, string wildcard)
 		{
-			String[] temp;
+			String[] subwildcards;
 
 			if (path == "" || path == null) return;
 
@@ -736,8 +736,8 @@ namespace SetupWizard
 				return;
 			}
 
-			temp = wildcard.Split(';');
-			foreach (string subwildcard in temp)
+			subwildcards = wildcard.Split(';');
+			foreach (string subwildcard in subwildcards)
 			{
 				CheckFileCount(name, path, subwildcard);
 			}

@@ -80,14 +80,14 @@ namespace SetupWizard
         /// </summary>
         public bool IniValueChanged()
         {
-            bool isTrue = false;
+            bool changed = false;
 
             if (_inivalue != _inidefault)
             {
-                isTrue = true;
+                changed = true;
             }
 
-            return isTrue;
+            return changed;
         }
 
         public string Name
