@@ -17,7 +17,7 @@ namespace SetupWizard
 		private bool disposed = false;
 		private	DownloadFile	downloadFile = null;
 		private	string			downloadPath;
-		private	List<	XmlOption>	emulatorOptions;
+		private	List<	XmlOption>	downloadOptions;
 		private	EventHandler	Button_EventHandler;
 		private	EventHandler	TextBox_EventHandler;
 		private	Label			pathLabel;
@@ -83,7 +83,7 @@ namespace SetupWizard
 			Button_EventHandler = new EventHandler(this.Button_Click);
 			TextBox_EventHandler = new EventHandler(this.TextBox_TextChanged);
 
-			emulatorOptions = options;
+			downloadOptions = options;
 			downloadPath = destinationFolder;
 
 			if (folderSelect)
@@ -124,9 +124,9 @@ namespace SetupWizard
 			columnHeaderFilename.Width = 150;
 			columnHeaderDescription.Width = 220;
 
-			System.Windows.Forms.ListViewItem[] items = new ListViewItem[emulatorOptions.Count];
+			System.Windows.Forms.ListViewItem[] items = new ListViewItem[downloadOptions.Count];
 			int i = 0;
-			foreach (XmlOption option in emulatorOptions)
+			foreach (XmlOption option in downloadOptions)
 			{
 				items[i] = new System.Windows.Forms.ListViewItem(new string[] {"", option.Name, option.Description}, -1);
 				i++;
@@ -210,7 +210,7 @@ namespace SetupWizard
 
 		private bool JumpToNextCheckedItem()
 		{
-			while (DownloadIndex < emulatorOptions.Count)
+			while (DownloadIndex < downloadOptions.Count)
 			{
 				if (fileList.Items[DownloadIndex].Checked == true)
 				{
@@ -375,7 +375,7 @@ namespace SetupWizard
 
 		private XmlOption GetCurrentOption()
 		{
-			return emulatorOptions[DownloadIndex];
+			return downloadOptions[DownloadIndex];
 		}
 
 		internal void ProcessExited(Object sender, EventArgs e)
