@@ -13,7 +13,7 @@ using Xunit;
 using static Wizard;
 
 /// <summary>
-/// Issue 9's jobs on the shipped slot, emulator and theme pages; downloads come from a local HTTP
+/// The shipped slot, emulator and theme pages; downloads come from a local HTTP
 /// server on 127.0.0.1 (the definition's theme URL, pointed at a free port), with or without Content-Length.
 /// </summary>
 public class EmulatorTests : IDisposable

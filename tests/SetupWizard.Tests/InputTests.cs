@@ -8,7 +8,7 @@ using Xunit;
 using static Wizard;
 
 /// <summary>
-/// Issue 8's jobs on the shipped Keyboard, Joystick and DVD pages: key and joystick capture into the
+/// The shipped Keyboard, Joystick and DVD pages: key and joystick capture into the
 /// custom-input INI, the controller and decoder lists into GameEx.ini.
 /// </summary>
 public class InputTests : IDisposable

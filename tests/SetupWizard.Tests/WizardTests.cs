@@ -10,7 +10,7 @@ using Xunit;
 using static Wizard;
 
 /// <summary>
-/// Issue 7's jobs through the wizard window as Main opens it, on the shipped definition.
+/// The wizard window as Main opens it, on the shipped definition.
 /// </summary>
 public class WizardTests : IDisposable
 {
