@@ -842,9 +842,9 @@ namespace SetupWizard
             setting.IniValue = ((TextBox)sender).Text;
         }
 
-        private void GetKey(string Key, ref string KeyName, ref int KeyCode)
+        private void GetKey(string title, ref string KeyName, ref int KeyCode)
         {     
-            using (frmGetKey frmKey = new frmGetKey(Key))
+            using (frmGetKey frmKey = new frmGetKey(title))
             {
                 frmKey.ShowDialog(Global.MainForm);
                 KeyName = frmKey.KeyName;
@@ -852,9 +852,9 @@ namespace SetupWizard
             }
         }
 
-        private void GetJoyValue(string CurrentJoyValue, ref string JoyName, ref int JoyValue)
+        private void GetJoyValue(string title, ref string JoyName, ref int JoyValue)
         {
-            using (frmGetJoyButton frmJoyButton = new frmGetJoyButton(CurrentJoyValue))
+            using (frmGetJoyButton frmJoyButton = new frmGetJoyButton(title))
             {
                 frmJoyButton.ShowDialog(Global.MainForm);
                 JoyName = frmJoyButton.JoyName;
